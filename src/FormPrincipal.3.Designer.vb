@@ -1,0 +1,61 @@
+Partial Class FormPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents MaskedTextBoxPeriodoCopia As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents ButtonCierraCopia As System.Windows.Forms.Button
+    Friend WithEvents ButtonConfirmaCopia As System.Windows.Forms.Button
+    Friend WithEvents PanelEsctruturaBejerman As System.Windows.Forms.Panel
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonProcesaBejerman As System.Windows.Forms.Button
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxCuota As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxAporte As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxRemuneracion As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBoxCUIL As System.Windows.Forms.ComboBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxSheet As System.Windows.Forms.ComboBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxLocalidadEmpleado As System.Windows.Forms.TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxDomicilioEmpleado As System.Windows.Forms.TextBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxCategorias As System.Windows.Forms.ComboBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxSexo As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelTasa As System.Windows.Forms.Label
+    Friend WithEvents FolderBrowserDialogDescargas As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents GroupBoxEstudioContable As System.Windows.Forms.GroupBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMailConta As System.Windows.Forms.TextBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTelefonoConta As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonContaCierra As System.Windows.Forms.Button
+    Friend WithEvents ButtonModificaConta As System.Windows.Forms.Button
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxLocalidadConta As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxDireccionConta As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxRazonSocialConta As System.Windows.Forms.TextBox
+    Friend WithEvents UltraExplorerBar1 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
+    Friend WithEvents UltraExplorerBarContainerControl1 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents ButtonDatosConta As System.Windows.Forms.Button
+    Friend WithEvents ButtonEmpleados As System.Windows.Forms.Button
+    Friend WithEvents ButtonEmpresas As System.Windows.Forms.Button
+    Friend WithEvents UltraExplorerBarContainerControl2 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents ButtonGenerar As System.Windows.Forms.Button
+    Friend WithEvents UltraExplorerBarContainerControl3 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents ButtonDescargaActualizaciones As System.Windows.Forms.Button
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents LabelFechaPagoElectronico As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ButtonAyuda As System.Windows.Forms.Button
+    Friend WithEvents CheckBoxCalculaPorcentaje As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxExcepcion As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+
+End Class
