@@ -133,6 +133,117 @@ Partial Public Class FormPrincipal
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Fills Dir_Array with the servers to try, each "host|port", from the same settings file that
+    ''' LeerConexion reads. Without the file the list stays empty and no server is tried.
+    ''' </summary>
+    Private Sub VerificarDatosConexion()
+        Dim Servidores As New List(Of String)
+        Try
+            Dim doc As XmlDocument = New XmlDocument()
+            doc.Load("ConectaCYSALOR-Bratemex.xml")
+            For Each node As XmlNode In doc.SelectNodes("/ConectionData/servidores/servidor")
+                Servidores.Add(Trim(node.InnerText))
+            Next
+        Catch xmlEx As Exception
+            Console.Write(xmlEx.ToString())
+        End Try
+        Dir_Array = Servidores.ToArray()
+    End Sub
+
+    ''' <summary>
+    ''' Makes sure the database holds every table and column the queries use, and the Dominios rows
+    ''' the program reads. Each one is probed with a query and created in the Catch when it is missing.
+    ''' </summary>
+    Private Sub VerificarEstructuraBase()
+        Dim Tablas As String(,) = {
+            {"Empresas", "IdEmpresa INT|CUIT NVARCHAR(13)|Descripcion NVARCHAR(50)|Domicilio NVARCHAR(100)|Localidad NVARCHAR(100)|Activa NCHAR(1)|Verificada NCHAR(1)"},
+            {"Empleados", "IdEmpleado INT|Empresa INT|CUIL NVARCHAR(13)|NombreApellido NVARCHAR(50)|FechaIngreso DATETIME|Afiliado NCHAR(1)|Activo NCHAR(1)|Sexo NCHAR(1)|Domicilio NVARCHAR(100)|Localidad NVARCHAR(100)|Categoria INT"},
+            {"Categorias", "IdCategoria INT|Descripcion NVARCHAR(50)"},
+            {"Declaras", "IdDeclara INT IDENTITY(1,1) PRIMARY KEY|Periodo INT|Tipo NCHAR(1)|Empresa INT|Empleado INT|Remuneracion NUMERIC(12,2)|Aporte NUMERIC(12,2)|Cuota NUMERIC(12,2)|Intereses NUMERIC(12,2)|Otros NUMERIC(12,2)"},
+            {"Envios", "Empresa INT|Periodo INT|Tipo NCHAR(1)|SegundoVencimiento DATETIME|Orden INT"},
+            {"Dominios", "IdDominio NVARCHAR(10)|DatoTexto NVARCHAR(100)|DatoNumerico NUMERIC(12,2)"}}
+        Dim T As Integer
+        Dim Columna As Object
+
+        For T = 0 To UBound(Tablas)
+            Try
+                cmd = New SqlCeCommand("SELECT * FROM " & Tablas(T, 0) & " WHERE 1 = 0", conn)
+                cmd.ExecuteReader().Close()
+            Catch ex As Exception
+                cmd = New SqlCeCommand("CREATE TABLE " & Tablas(T, 0) & " (" & Replace(Tablas(T, 1), "|", ", ") & ")", conn)
+                cmd.ExecuteNonQuery()
+            End Try
+            For Each Columna In Split(Tablas(T, 1), "|")
+                Try
+                    cmd = New SqlCeCommand("SELECT " & Split(Columna, " ")(0) & " FROM " & Tablas(T, 0) & " WHERE 1 = 0", conn)
+                    cmd.ExecuteReader().Close()
+                Catch ex As Exception
+                    cmd = New SqlCeCommand("ALTER TABLE " & Tablas(T, 0) & " ADD " & Columna, conn)
+                    cmd.ExecuteNonQuery()
+                End Try
+            Next
+        Next
+
+        ' The firm data start empty; ULTREM holds the last message read, PORAUT the percentage
+        ' option and TASINT the monthly interest rate for a late payment.
+        Dim Dominios As Object(,) = {{"CONAPE", DBNull.Value, DBNull.Value}, {"CONDOM", DBNull.Value, DBNull.Value},
+                                     {"CONLOC", DBNull.Value, DBNull.Value}, {"CONTEL", DBNull.Value, DBNull.Value},
+                                     {"CONMAIL", DBNull.Value, DBNull.Value}, {"ULTREM", "S", 0}, {"PORAUT", "N", DBNull.Value},
+                                     {"TASINT", DBNull.Value, 3}}
+        For T = 0 To UBound(Dominios)
+            cmd = New SqlCeCommand("SELECT IdDominio FROM Dominios WHERE IdDominio = @IdDominio", conn)
+            cmd.Parameters.AddWithValue("@IdDominio", Dominios(T, 0))
+            rdr = cmd.ExecuteReader()
+            If Not rdr.Read() Then
+                cmd = New SqlCeCommand("INSERT INTO Dominios (IdDominio, DatoTexto, DatoNumerico) VALUES (@IdDominio, @DatoTexto, @DatoNumerico)", conn)
+                cmd.Parameters.AddWithValue("@IdDominio", Dominios(T, 0))
+                cmd.Parameters.AddWithValue("@DatoTexto", Dominios(T, 1))
+                cmd.Parameters.AddWithValue("@DatoNumerico", Dominios(T, 2))
+                cmd.ExecuteNonQuery()
+            End If
+            rdr.Close()
+        Next
+
+        ' A few categories, so that an employee can be saved.
+        cmd = New SqlCeCommand("SELECT Count(*) AS Cantidad FROM Categorias", conn)
+        rdr = cmd.ExecuteReader()
+        rdr.Read()
+        If rdr.Item("Cantidad") = 0 Then
+            Dim Categorias As String() = {"ADMINISTRATIVO", "CAJERO", "MAESTRANZA", "VENDEDOR"}
+            For T = 0 To UBound(Categorias)
+                cmd = New SqlCeCommand("INSERT INTO Categorias (IdCategoria, Descripcion) VALUES (@IdCategoria, @Descripcion)", conn)
+                cmd.Parameters.AddWithValue("@IdCategoria", T + 1)
+                cmd.Parameters.AddWithValue("@Descripcion", Categorias(T))
+                cmd.ExecuteNonQuery()
+            Next
+        End If
+        rdr.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the values the program reads from Dominios: the percentage option, the last message
+    ''' read and whether to show it again, and the monthly interest rate.
+    ''' </summary>
+    Private Sub CargarValores()
+        cmd = New SqlCeCommand("SELECT DatoTexto FROM Dominios WHERE IdDominio = 'PORAUT'", conn)
+        rdr = cmd.ExecuteReader()
+        rdr.Read()
+        CalculaPorcentaje = (rdr.Item("DatoTexto") & "" = "S")
+
+        cmd = New SqlCeCommand("SELECT DatoNumerico, DatoTexto FROM Dominios WHERE IdDominio = 'ULTREM'", conn)
+        rdr = cmd.ExecuteReader()
+        rdr.Read()
+        UltimoMensaje = IIf(IsDBNull(rdr.Item("DatoNumerico")), 0, rdr.Item("DatoNumerico"))
+        MostrarMensaje = rdr.Item("DatoTexto") & ""
+
+        cmd = New SqlCeCommand("SELECT DatoNumerico FROM Dominios WHERE IdDominio = 'TASINT'", conn)
+        rdr = cmd.ExecuteReader()
+        rdr.Read()
+        TasaInteres = IIf(IsDBNull(rdr.Item("DatoNumerico")), 0, rdr.Item("DatoNumerico"))
+        LabelTasa.Text = Format(TasaInteres, "0.00")
+    End Sub
+
     Private Sub TimerWebService_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerWebService.Tick
         Dim P As Integer
         Dim Pos0 As String

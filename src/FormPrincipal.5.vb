@@ -166,7 +166,7 @@ Partial Public Class FormPrincipal
         strStreamReader = WRequest(Xml_webserver & ":" & Xml_port & "/vencimiento?periodo=" & MaskedTextBoxPeriodo.Text & "&empresa=" & LabelCUITGenera.Text & "", "GET", "")
         If Mid(strStreamReader, 1, 3) = "ven" Then
             Dim parts As Object = Split(strStreamReader, "|")
-            Dim ultimoDigitoCuit As String = Right(LabelCUITGenera.Text, 1)
+            Dim ultimoDigitoCuit As String = Strings.Right(LabelCUITGenera.Text, 1)
             ' The due date depends on the CUIT's last digit, two digits per slot. A CUIT ending in
             ' 0 or 1 takes parts(1), 2 or 3 takes parts(2), and so on up to 8 or 9 taking
             ' parts(5). The string digit is converted for the numeric Case tests because Option
@@ -330,6 +330,32 @@ Partial Public Class FormPrincipal
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' True only when the 11 digits (dashes removed) pass DigitoVerificador and AFIP's padron answers
+    ''' for them; that answer is kept in PersonaAFIP. With Modo "V" a pass also marks the company
+    ''' loaded in IdEmpresa as verified.
+    ''' </summary>
+    Private Function VerificarCUIT(ByVal CUIT As String, ByVal Modo As String) As Boolean
+        Dim CUITNumero As String = Replace(CUIT, "-", "")
+        VerificarCUIT = False
+        PersonaAFIP = Nothing
+        If Len(CUITNumero) <> 11 Or Not IsNumeric(CUITNumero) Then Exit Function
+        If DigitoVerificador(Mid(CUITNumero, 1, 10)) <> CInt(Mid(CUITNumero, 11, 1)) Then Exit Function
+
+        PersonaAFIP = ObtenerDatosAFIP(CLng(CUITNumero))
+        If IsNothing(PersonaAFIP) Then Exit Function
+        VerificarCUIT = True
+
+        If Modo = "V" Then
+            myTrans = conn.BeginTransaction()
+            cmd = New SqlCeCommand("UPDATE Empresas SET Verificada = 'S' WHERE IdEmpresa = @IdEmpresa", conn)
+            cmd.Parameters.AddWithValue("@IdEmpresa", IdEmpresa)
+            cmd.Transaction = myTrans
+            cmd.ExecuteNonQuery()
+            myTrans.Commit(CommitMode.Immediate)
+        End If
+    End Function
 
     Private Sub MaskedTextBoxCUILAlta_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles MaskedTextBoxCUILAlta.KeyPress
         Dim asccui As Int16 = Asc(e.KeyChar)

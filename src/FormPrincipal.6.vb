@@ -48,6 +48,72 @@ Partial Public Class FormPrincipal
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' Interest for paying on the second due date: each row of the company, period and type on
+    ''' screen gets (Aporte + Cuota + Otros) x TasaInteres / 100 x days late / 30, rounded to cents,
+    ''' the days counted from the first due date.
+    ''' </summary>
+    Private Sub CalcularIntereses()
+        GrabarIntereses(TasaInteres / 100 * DateDiff(DateInterval.Day, VencimientoOriginal, DateTimePickerSegundoVencimiento.Value.Date) / 30)
+    End Sub
+
+    ''' <summary>
+    ''' Back to the first due date: the interest of the rows on screen is removed.
+    ''' </summary>
+    Private Sub SacaIntereses()
+        GrabarIntereses(0)
+    End Sub
+
+    ''' <summary>
+    ''' Intereses = (Aporte + Cuota + Otros) x Factor for the rows on screen; the grid and totals are reloaded.
+    ''' </summary>
+    Private Sub GrabarIntereses(ByVal Factor As Double)
+        cmd = New SqlCeCommand("UPDATE Declaras SET Intereses = ROUND((Aporte + Cuota + Otros) * @Factor, 2) WHERE Empresa = @Empresa AND Periodo = @Periodo AND Tipo = @Tipo", conn)
+        cmd.Parameters.AddWithValue("@Factor", Factor)
+        cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+        cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
+        cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+        cmd.ExecuteNonQuery()
+        CargarGrillaDeclara()
+    End Sub
+
+    ''' <summary>
+    ''' UltimoEnvio becomes the order number of this sending: 1 when Envios has no sending for the
+    ''' company, period and type, else the last one's order plus 1.
+    ''' </summary>
+    Private Sub BuscarUltimoEnvio()
+        cmd = New SqlCeCommand("SELECT Orden FROM Envios WHERE Empresa = @Empresa AND Periodo = @Periodo AND Tipo = @Tipo", conn)
+        cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+        cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
+        cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+        rdr = cmd.ExecuteReader()
+        If rdr.Read() AndAlso Not IsDBNull(rdr.Item("Orden")) Then
+            UltimoEnvio = rdr.Item("Orden") + 1
+        Else
+            UltimoEnvio = 1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Records the sending the server accepted: its order and the second due date, with 20010101
+    ''' standing for the first as ButtonGeneraDeclara_Click stores it. The row is added when missing.
+    ''' </summary>
+    Private Sub ActualizaEnvio()
+        myTrans = conn.BeginTransaction()
+        cmd = New SqlCeCommand("UPDATE Envios SET Orden = @Orden, SegundoVencimiento = @SegundoVencimiento WHERE Empresa = @Empresa AND Periodo = @Periodo AND Tipo = @Tipo", conn)
+        cmd.Parameters.AddWithValue("@Orden", UltimoEnvio)
+        cmd.Parameters.AddWithValue("@SegundoVencimiento", IIf(RadioButtonSegundoVencimiento.Checked, Format(DateTimePickerSegundoVencimiento.Value, "yyyyMMdd"), "20010101"))
+        cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+        cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
+        cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+        cmd.Transaction = myTrans
+        If cmd.ExecuteNonQuery() = 0 Then
+            cmd.CommandText = "INSERT INTO Envios (Empresa, Periodo, Tipo, SegundoVencimiento, Orden) VALUES (@Empresa, @Periodo, @Tipo, @SegundoVencimiento, @Orden)"
+            cmd.ExecuteNonQuery()
+        End If
+        myTrans.Commit(CommitMode.Immediate)
+    End Sub
+
     Private Sub ButtonGeneraDeclara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonGeneraDeclara.Click
         ' A zero deposit total stops the send before anything is written to Envios.
         If CDec(LabeTotalDeposito.Text) = 0 Then

@@ -27,6 +27,12 @@ Module Module1
 
 
         Try
+            ' A new installation has no database yet: an empty one is created here and
+            ' VerificarEstructuraBase gives it its tables.
+            If Not File.Exists(conn.DataSource) Then
+                Dim Motor As New SqlCeEngine(conn.ConnectionString)
+                Motor.CreateDatabase()
+            End If
             conn.Open()
             Conectado = True
         Catch ex As Exception
