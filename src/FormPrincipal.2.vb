@@ -121,6 +121,12 @@ Partial Public Class FormPrincipal
                         Case "Credentials_pass"
                             Xml_Credentials_pass = node.InnerText
 
+                        Case "wsaa"
+                            UrlWsaa = node.InnerText
+
+                        Case "padron"
+                            UrlPadron = node.InnerText
+
                     End Select
 
                 Next

@@ -65,6 +65,11 @@ Partial Public Class FormPrincipal
         UltraExplorerBar1.Enabled = True
     End Sub
 
+    Private Sub ButtonSalir_Click(sender As Object, e As EventArgs) Handles ButtonSalir.Click
+        ' Closing the main form ends the program; Form1_FormClosed closes the connection.
+        Me.Close()
+    End Sub
+
     Private Sub DesactivaBarra()
         UltraExplorerBar1.Enabled = False
     End Sub
@@ -110,7 +115,7 @@ Partial Public Class FormPrincipal
         End If
     End Sub
 
-    Private Sub TextBoxDomicilio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBoxDomicilio.KeyPress
+    Private Sub TextBoxDomicilio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBoxDomicilio.KeyPress, TextBoxRazonSocialConta.KeyPress, TextBoxDireccionConta.KeyPress, TextBoxLocalidadConta.KeyPress, TextBoxDomicilioEmpleado.KeyPress, TextBoxLocalidadEmpleado.KeyPress
         e.KeyChar = UCase(e.KeyChar)
         'Letras
         If Char.IsLetter(e.KeyChar) Then

@@ -40,6 +40,15 @@ Partial Public Class FormPrincipal
         End If
     End Sub
 
+    Private Sub TextBoxNombreApellido_TextChanged(sender As Object, e As System.EventArgs) Handles TextBoxNombreApellido.TextChanged, TextBoxDomicilioEmpleado.TextChanged, TextBoxLocalidadEmpleado.TextChanged
+        ' A blank field is refused by ValidarDatosEmpleado, so it shows red.
+        If Trim(sender.Text) = "" Then
+            sender.BackColor = Color.PaleVioletRed
+        Else
+            sender.BackColor = Color.PaleGreen
+        End If
+    End Sub
+
     Private Sub CheckBoxAfiliado_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles CheckBoxAfiliado.KeyPress
         If e.KeyChar = Chr(Keys.Enter) Then
             CheckBoxActivo.Focus()
@@ -140,6 +149,18 @@ Partial Public Class FormPrincipal
                 MaskedTextBoxPeriodo.Focus()
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's MaskedTextBox raises no KeyPress while it has a mask, so there Enter is handed from
+    ''' KeyDown to the KeyPress handlers (.NET raises both, and needs nothing from here).
+    ''' </summary>
+    Private Sub MaskedTextBoxPeriodo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MaskedTextBoxPeriodo.KeyDown, MaskedTextBoxCuitAlta.KeyDown, MaskedTextBoxCUILAlta.KeyDown
+        If e.KeyCode <> Keys.Enter Or Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim Enter As New System.Windows.Forms.KeyPressEventArgs(ChrW(Keys.Enter))
+        If sender Is MaskedTextBoxPeriodo Then MaskedTextBoxPeriodo_KeyPress(sender, Enter)
+        If sender Is MaskedTextBoxCuitAlta Then MaskedTextBoxCuitAlta_KeyPress(sender, Enter)
+        If sender Is MaskedTextBoxCUILAlta Then MaskedTextBoxCUILAlta_KeyPress(sender, Enter)
     End Sub
 
     Private Sub MaskedTextBoxPeriodo_LostFocus(sender As Object, e As System.EventArgs) Handles MaskedTextBoxPeriodo.LostFocus
@@ -295,6 +316,142 @@ Partial Public Class FormPrincipal
             ' it again.
             FileClose(1)
         End Try
+    End Sub
+
+    Private Sub ButtonImportarAportes_Click(sender As System.Object, e As System.EventArgs) Handles ButtonImportarAportes.Click
+        ' One employee a line: CUIL;Remuneracion;Aporte;Cuota;Otros
+        ImportarAportes(";", 1)
+    End Sub
+
+    Private Sub ButtonHollistor_Click(sender As System.Object, e As System.EventArgs) Handles ButtonHollistor.Click
+        ' Holistor's export, one employee a line: CUIL, name, Remuneracion, Aporte, Cuota, Otros, split by tabs
+        ImportarAportes(vbTab, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Reads a text file of contributions into the Declaras rows of the period on screen: the CUIL
+    ''' is the first field and the four amounts start at field PrimerImporte. Lines whose CUIL is not
+    ''' an employee of the company are skipped and listed at the end.
+    ''' </summary>
+    Private Sub ImportarAportes(ByVal Separador As String, ByVal PrimerImporte As Integer)
+        Dim Linea As String
+        Dim Omitidos As String = ""
+        OpenFileDialogEmpleados.Filter = "*.txt|*.csv"
+        OpenFileDialogEmpleados.FileName = "*.*"
+        If OpenFileDialogEmpleados.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        Try
+            FileOpen(1, OpenFileDialogEmpleados.FileName, OpenMode.Input)
+            Do While Not (EOF(1))
+                Linea = LineInput(1)
+                Dim parts As Object = Split(Linea, Separador)
+                If Trim(Linea) <> "" Then
+                    If UBound(parts) < PrimerImporte + 3 OrElse Not GrabarAporteImportado(parts(0), parts(PrimerImporte), parts(PrimerImporte + 1), parts(PrimerImporte + 2), parts(PrimerImporte + 3)) Then
+                        Omitidos = Omitidos & vbCrLf & Linea
+                    End If
+                End If
+            Loop
+        Catch ex As System.Exception
+            MsgBox("Hay un error " & ex.Message)
+        Finally
+            FileClose(1)
+        End Try
+        CargarGrillaDeclara()
+        If Omitidos <> "" Then
+            MsgBox("No se importaron estas líneas, su CUIL no es de un empleado de la empresa:" & Omitidos)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes one employee's imported amounts into the Declaras row of the period on screen; the
+    ''' CUIL may come with or without dashes, and Otros as Nothing keeps the row's. False when it is
+    ''' not an employee of the company.
+    ''' </summary>
+    Private Function GrabarAporteImportado(ByVal CUIL As String, ByVal Remuneracion As String, ByVal Aporte As String, ByVal Cuota As String, ByVal Otros As String) As Boolean
+        CUIL = Replace(Trim(CUIL), "-", "")
+        cmd = New SqlCeCommand("UPDATE Declaras SET Remuneracion = @Remuneracion, Aporte = @Aporte, Cuota = @Cuota, Otros = COALESCE(@Otros, Otros)" &
+                               " WHERE Empresa = @Empresa AND Periodo = @Periodo AND Tipo = @Tipo" &
+                               " AND Empleado IN ( SELECT IdEmpleado FROM Empleados WHERE Empresa = @Empresa AND CUIL = @CUIL )", conn)
+        cmd.Parameters.AddWithValue("@Remuneracion", ArreglaCommaWin(Trim(Remuneracion)))
+        cmd.Parameters.AddWithValue("@Aporte", ArreglaCommaWin(Trim(Aporte)))
+        cmd.Parameters.AddWithValue("@Cuota", ArreglaCommaWin(Trim(Cuota)))
+        cmd.Parameters.AddWithValue("@Otros", IIf(IsNothing(Otros), DBNull.Value, ArreglaCommaWin(Trim(Otros))))
+        cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+        cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
+        cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+        cmd.Parameters.AddWithValue("@CUIL", Mid(CUIL, 1, 2) & "-" & Mid(CUIL, 3, 8) & "-" & Mid(CUIL, 11, 1))
+        Return cmd.ExecuteNonQuery() > 0
+    End Function
+
+    ''' <summary>
+    ''' Opens a Bejerman workbook in Excel and lists its sheets; picking one lists its headings.
+    ''' </summary>
+    Private Sub ButtonBejerman_Click(sender As System.Object, e As System.EventArgs) Handles ButtonBejerman.Click
+        OpenFileDialogEmpleados.Filter = "Excel|*.xls;*.xlsx"
+        OpenFileDialogEmpleados.FileName = "*.*"
+        If OpenFileDialogEmpleados.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        objXLApp = CreateObject("Excel.Application")
+        objXLWb = objXLApp.Workbooks.Open(OpenFileDialogEmpleados.FileName)
+        ComboBoxSheet.Items.Clear()
+        For Each objXLWs In objXLWb.Worksheets
+            ComboBoxSheet.Items.Add(objXLWs.Name)
+        Next
+        PanelEsctruturaBejerman.Visible = True
+    End Sub
+
+    Private Sub ComboBoxSheet_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxSheet.SelectedIndexChanged
+        SheetBejerman = ComboBoxSheet.Text
+        objXLWs = objXLWb.Worksheets(SheetBejerman)
+        objRange = objXLWs.UsedRange
+        FilasBejerman = objRange.Rows.Count
+        ColumnasBejerman = objRange.Columns.Count
+        For Each Combo As ComboBox In {ComboBoxCUIL, ComboBoxRemuneracion, ComboBoxAporte, ComboBoxCuota}
+            Combo.Items.Clear()
+            For Columna As Integer = 1 To ColumnasBejerman
+                Combo.Items.Add(objXLWs.Cells(1, Columna).Value & "")
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes each data row of the sheet, from the columns chosen for CUIL, Remuneración, Aporte
+    ''' and Cuota, into the Declaras row of the employee with that CUIL; then closes the workbook.
+    ''' </summary>
+    Private Sub ButtonProcesaBejerman_Click(sender As System.Object, e As System.EventArgs) Handles ButtonProcesaBejerman.Click
+        If ComboBoxCUIL.SelectedIndex < 0 Or ComboBoxRemuneracion.SelectedIndex < 0 Or ComboBoxAporte.SelectedIndex < 0 Or ComboBoxCuota.SelectedIndex < 0 Then
+            msg = "Elija la hoja y sus columnas de CUIL, Remuneración, Aporte y Cuota"
+            style = MsgBoxStyle.OkOnly
+            title = "Validación de datos"
+            MsgBox(msg, style, title)
+            Exit Sub
+        End If
+        Dim Omitidos As String = ""
+        For Fila As Integer = 2 To FilasBejerman
+            Dim CUIL As String = objXLWs.Cells(Fila, ComboBoxCUIL.SelectedIndex + 1).Value & ""
+            If Trim(CUIL) <> "" Then
+                If Not GrabarAporteImportado(CUIL, objXLWs.Cells(Fila, ComboBoxRemuneracion.SelectedIndex + 1).Value & "", objXLWs.Cells(Fila, ComboBoxAporte.SelectedIndex + 1).Value & "", objXLWs.Cells(Fila, ComboBoxCuota.SelectedIndex + 1).Value & "", Nothing) Then
+                    Omitidos = Omitidos & vbCrLf & CUIL
+                End If
+            End If
+        Next
+        CerrarBejerman()
+        CargarGrillaDeclara()
+        If Omitidos <> "" Then
+            MsgBox("No se importaron estos CUIL, no son de empleados de la empresa:" & Omitidos)
+        End If
+    End Sub
+
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+        CerrarBejerman()
+    End Sub
+
+    Private Sub CerrarBejerman()
+        objXLWb.Close(False)
+        objXLApp.Quit()
+        objRange = Nothing
+        objXLWs = Nothing
+        objXLWb = Nothing
+        objXLApp = Nothing
+        PanelEsctruturaBejerman.Visible = False
     End Sub
 
     Private Sub MaskedTextBoxCuitAlta_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles MaskedTextBoxCuitAlta.KeyPress
@@ -467,6 +624,139 @@ Partial Public Class FormPrincipal
     End Sub
 
     Private Sub DataGridViewDeclaras_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewDeclaras.CellContentClick
+    End Sub
+
+    Private Sub ButtonGrabar_Click(sender As System.Object, e As System.EventArgs) Handles ButtonGrabar.Click
+        PanelOpciones.Visible = False
+        PanelGrabar.Visible = True
+    End Sub
+
+    Private Sub TextBoxRemuneracion_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxRemuneracion.KeyPress, TextBoxAporte.KeyPress, TextBoxCuota.KeyPress, TextBoxOtrosConceptos.KeyPress
+        Dim ascmon As Int16 = Asc(e.KeyChar)
+        ascmon = SoloNumerosMoneda(ascmon)
+        If ascmon = 0 Then
+            e.Handled = True
+        End If
+        ' Enter goes to the next amount; the union fee is skipped while it is disabled.
+        If e.KeyChar = Chr(Keys.Enter) Then
+            If sender Is TextBoxRemuneracion Then
+                TextBoxAporte.Focus()
+            ElseIf sender Is TextBoxAporte And TextBoxCuota.Enabled Then
+                TextBoxCuota.Focus()
+            ElseIf sender Is TextBoxOtrosConceptos Then
+                ButtonGrabaAportes.Focus()
+            Else
+                TextBoxOtrosConceptos.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub TextBoxRemuneracion_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxRemuneracion.LostFocus
+        ' With Calcula Porcentaje on, the aporte is 2 % and the union fee 1 % of the remuneration,
+        ' the rates of the control values in BuscarVencimientos.
+        If CalculaPorcentaje Then
+            TextBoxAporte.Text = Format(Val(ArreglaCommaWin(TextBoxRemuneracion.Text)) * 0.02, "0.00")
+            If TextBoxCuota.Enabled Then
+                TextBoxCuota.Text = Format(Val(ArreglaCommaWin(TextBoxRemuneracion.Text)) * 0.01, "0.00")
+            End If
+        End If
+    End Sub
+
+    Private Sub TextBoxAporte_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxAporte.LostFocus, TextBoxCuota.LostFocus
+        If CheckBoxExcepcion.Checked Then Exit Sub
+        If sender Is TextBoxCuota And Not TextBoxCuota.Enabled Then Exit Sub
+        If Not AporteMinimo(sender) Then
+            MsgBox(msg, style, title)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' False when the aporte or union fee field holds less than its control value (AporteCtrl,
+    ''' CuotaCtrl); msg then says so.
+    ''' </summary>
+    Private Function AporteMinimo(ByVal Campo As TextBox) As Boolean
+        Dim Minimo As Double = IIf(Campo Is TextBoxAporte, AporteCtrl, CuotaCtrl)
+        AporteMinimo = Val(ArreglaCommaWin(Campo.Text)) >= Minimo
+        msg = IIf(Campo Is TextBoxAporte, "El aporte", "La cuota") & " no puede ser menor a " & Format(Minimo, "###,##0.00")
+        style = MsgBoxStyle.OkOnly
+        title = "Aviso de control"
+    End Function
+
+    Private Sub TextBoxOtrosConceptos_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxOtrosConceptos.LostFocus
+        If Trim(TextBoxOtrosConceptos.Text) = "" Then
+            TextBoxOtrosConceptos.Text = "0"
+        End If
+    End Sub
+
+    Private Sub ButtonGrabaAportes_Click(sender As System.Object, e As System.EventArgs) Handles ButtonGrabaAportes.Click
+        ' Amounts under the control values are refused unless Excepción is checked.
+        If Not CheckBoxExcepcion.Checked Then
+            If Not AporteMinimo(TextBoxAporte) OrElse (TextBoxCuota.Enabled AndAlso Not AporteMinimo(TextBoxCuota)) Then
+                MsgBox(msg, style, title)
+                Exit Sub
+            End If
+        End If
+        ModificaAportes()
+        CargarGrillaDeclara()
+    End Sub
+
+    Private Sub RadioButtonPrimerVencimiento_Click(sender As System.Object, e As System.EventArgs) Handles RadioButtonPrimerVencimiento.Click
+        DateTimePickerSegundoVencimiento.Enabled = False
+        DateTimePickerSegundoVencimiento.Value = DateValue(LabelFechaVencimiento.Text)
+        SacaIntereses()
+    End Sub
+
+    Private Sub RadioButtonSegundoVencimiento_Click(sender As System.Object, e As System.EventArgs) Handles RadioButtonSegundoVencimiento.Click
+        ' The user picks the second due date; its ValueChanged computes the interest.
+        DateTimePickerSegundoVencimiento.Enabled = True
+        DateTimePickerSegundoVencimiento.Focus()
+    End Sub
+
+    Private Sub ButtonCopiar_Click(sender As System.Object, e As System.EventArgs) Handles ButtonCopiar.Click
+        PanelOpciones.Visible = False
+        PanelCopiaPeriodo.Visible = True
+        MaskedTextBoxPeriodoCopia.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Copies the amounts of the company's employees from the period typed in the copy panel into
+    ''' the period on screen, same type, then closes the panel and reloads the grid.
+    ''' </summary>
+    Private Sub ButtonConfirmaCopia_Click(sender As System.Object, e As System.EventArgs) Handles ButtonConfirmaCopia.Click
+        If Not MaskedTextBoxPeriodoCopia.MaskFull Then
+            msg = "Ingrese el período a copiar"
+            style = MsgBoxStyle.OkOnly
+            title = "Validación de datos"
+            MsgBox(msg, style, title)
+            MaskedTextBoxPeriodoCopia.Focus()
+            Exit Sub
+        End If
+        MaskedTextBoxPeriodoCopia.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
+
+        cmd = New SqlCeCommand("SELECT Empleado, Remuneracion, Aporte, Cuota, Otros FROM Declaras WHERE Empresa = @Empresa AND Periodo = @PeriodoCopia AND Tipo = @Tipo", conn)
+        cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+        cmd.Parameters.AddWithValue("@PeriodoCopia", MaskedTextBoxPeriodoCopia.Text)
+        cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+        Dim drCopia As SqlCeDataReader = cmd.ExecuteReader()
+        myTrans = conn.BeginTransaction()
+        While drCopia.Read()
+            cmd = New SqlCeCommand("UPDATE Declaras SET Remuneracion = @Remuneracion, Aporte = @Aporte, Cuota = @Cuota, Otros = @Otros WHERE Empresa = @Empresa AND Periodo = @Periodo AND Tipo = @Tipo AND Empleado = @Empleado", conn)
+            cmd.Parameters.AddWithValue("@Remuneracion", drCopia("Remuneracion"))
+            cmd.Parameters.AddWithValue("@Aporte", drCopia("Aporte"))
+            cmd.Parameters.AddWithValue("@Cuota", drCopia("Cuota"))
+            cmd.Parameters.AddWithValue("@Otros", drCopia("Otros"))
+            cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
+            cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
+            cmd.Parameters.AddWithValue("@Tipo", IIf(RadioButtonOriginal.Checked, "O", "R"))
+            cmd.Parameters.AddWithValue("@Empleado", drCopia("Empleado"))
+            cmd.Transaction = myTrans
+            cmd.ExecuteNonQuery()
+        End While
+        myTrans.Commit(CommitMode.Immediate)
+
+        PanelCopiaPeriodo.Visible = False
+        PanelOpciones.Visible = True
+        CargarGrillaDeclara()
     End Sub
 
     Private Sub ModificaAportes()

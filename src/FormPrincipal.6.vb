@@ -148,7 +148,8 @@ Partial Public Class FormPrincipal
             MsgBox(msg, style, title)
             Exit Sub
         End If
-        Dim resp As String = EnviaInfoWebService()
+        ' A declaration longer than one 1000-character piece goes in parts.
+        Dim resp As String = If(Len(InfoEnvio) > 1000, EnviaInfoWebServiceLarge(), EnviaInfoWebService())
         ' The voucher prints only when the server replies exactly "ok".
         If resp = "ok" Then
             ImprimirComprobante()

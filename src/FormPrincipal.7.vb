@@ -15,6 +15,47 @@ Partial Public Class FormPrincipal
         End If
     End Sub
     
+    Private Sub TextBoxRazonSocialConta_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxRazonSocialConta.TextChanged, TextBoxDireccionConta.TextChanged
+        ' Name and address need at least 8 characters after trimming, as VerificarConta requires.
+        If Len(Trim(sender.Text)) >= 8 Then
+            sender.BackColor = Color.PaleGreen
+        Else
+            sender.BackColor = Color.PaleVioletRed
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores the five firm values in their Dominios rows, then checks them as the other panels do:
+    ''' invalid data keep the panel open with MensajeErrorEstudioContable, valid data close it.
+    ''' </summary>
+    Private Sub ButtonModificaConta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonModificaConta.Click
+        Dim Valores As String(,) = {{"CONAPE", TextBoxRazonSocialConta.Text}, {"CONDOM", TextBoxDireccionConta.Text}, {"CONLOC", TextBoxLocalidadConta.Text},
+                                    {"CONTEL", TextBoxTelefonoConta.Text}, {"CONMAIL", TextBoxMailConta.Text}}
+        myTrans = conn.BeginTransaction()
+        For V As Integer = 0 To UBound(Valores)
+            cmd = New SqlCeCommand("UPDATE Dominios SET DatoTexto = @DatoTexto WHERE IdDominio = @IdDominio", conn)
+            cmd.Parameters.AddWithValue("@DatoTexto", Valores(V, 1))
+            cmd.Parameters.AddWithValue("@IdDominio", Valores(V, 0))
+            cmd.Transaction = myTrans
+            cmd.ExecuteNonQuery()
+        Next
+        myTrans.Commit(CommitMode.Immediate)
+
+        VerificarConta()
+        If Not DatosConta Then
+            msg = MensajeErrorEstudioContable
+            style = MsgBoxStyle.OkOnly
+            title = "Verificar datos"
+            MsgBox(msg, style, title)
+        Else
+            ActivaBarra()
+        End If
+    End Sub
+
+    Private Sub ButtonContaCierra_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonContaCierra.Click
+        ActivaBarra()
+    End Sub
+
     Private Sub TextBoxTelefonoConta_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxTelefonoConta.KeyPress
         ' Upper-casing comes first, so the checks below see the converted character.
         e.KeyChar = UCase(e.KeyChar)

@@ -19,6 +19,10 @@ Module TicketAFIP
     Public CUIT As String
     Public PathTicket As String
 
+    ' AFIP's two addresses; LeerConexion takes them from the settings file when it names them.
+    Public UrlWsaa As String = "https://wsaa.afip.gov.ar/ws/services/LoginCms?wsdl"
+    Public UrlPadron As String = "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA5"
+
     Public XmlStrLoginTicketRequestTemplate As String = "<loginTicketRequest><header><uniqueId></uniqueId><generationTime></generationTime><expirationTime></expirationTime></header><service></service></loginTicketRequest>"
 
     ' --------------------------------------------------------
@@ -40,7 +44,7 @@ Module TicketAFIP
         Dim RESP As String
         RESP = ObtenerTicket()
         If RESP = "ok" Then
-            objetoPersonaA5.Url = "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA5"
+            objetoPersonaA5.Url = UrlPadron
             Try
                 pr = objetoPersonaA5.getPersona(Token, Sign, CUIT, CUITBusqueda)
             Catch ex As Exception
@@ -67,7 +71,7 @@ Module TicketAFIP
 
         resp = "ok"
         If Not FileIO.FileSystem.FileExists(PathTicket) Then
-            resp = ObtenerLoginTicketResponse("Produccion", "https://wsaa.afip.gov.ar/ws/services/LoginCms?wsdl", ArchivoCertificado, passwordSeguro, "", "", "")
+            resp = ObtenerLoginTicketResponse("Produccion", UrlWsaa, ArchivoCertificado, passwordSeguro, "", "", "")
         End If
 
         If resp = "ok" Then
@@ -94,7 +98,7 @@ Module TicketAFIP
                 Next
                 Return "ok"
             Else
-                resp = ObtenerLoginTicketResponse("Produccion", "https://wsaa.afip.gov.ar/ws/services/LoginCms?WSDL", ArchivoCertificado, passwordSeguro, "", "", "")
+                resp = ObtenerLoginTicketResponse("Produccion", UrlWsaa, ArchivoCertificado, passwordSeguro, "", "", "")
                 If resp = "ok" Then
                     document.Load(PathTicket)
                     nodeList = document.SelectNodes("/loginTicketResponse/header")
@@ -251,12 +255,12 @@ Module TicketAFIP
         ' ----------------------------------------------------------------
         Public Shared Function ObtieneCertificadoDesdeArchivo(ByVal argArchivo As String, ByVal argPassword As System.Security.SecureString) As System.Security.Cryptography.X509Certificates.X509Certificate2
             'Asigna certificado
-            Dim objCertTemp As New System.Security.Cryptography.X509Certificates.X509Certificate2
+            Dim objCertTemp As System.Security.Cryptography.X509Certificates.X509Certificate2
             Try
                 If argPassword.IsReadOnly Then
-                    objCertTemp.Import(My.Computer.FileSystem.ReadAllBytes(argArchivo), argPassword, System.Security.Cryptography.X509Certificates.X509KeyStorageFlags.PersistKeySet)
+                    objCertTemp = New System.Security.Cryptography.X509Certificates.X509Certificate2(My.Computer.FileSystem.ReadAllBytes(argArchivo), argPassword, System.Security.Cryptography.X509Certificates.X509KeyStorageFlags.PersistKeySet)
                 Else
-                    objCertTemp.Import(My.Computer.FileSystem.ReadAllBytes(argArchivo))
+                    objCertTemp = New System.Security.Cryptography.X509Certificates.X509Certificate2(My.Computer.FileSystem.ReadAllBytes(argArchivo))
                 End If
                 Return objCertTemp
             Catch excepcionImportandoCertificado As Exception

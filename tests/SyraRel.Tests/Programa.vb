@@ -20,14 +20,19 @@ Public Class Programa
     Private ReadOnly HiloUI As Thread
     Private ReadOnly Vigia As Thread
     Private ReadOnly Inicial As String = Directory.GetCurrentDirectory()
+    Private Fin As Boolean
 
-    Public Sub New(Optional ByVal servidor As String = "http://127.0.0.1|9", Optional ByVal carpeta As String = Nothing, Optional ByVal preparar As Action(Of String) = Nothing)
+    ''' <summary>Whether Dispose deletes the working folder (by default, when this run made it).</summary>
+    Public Borrar As Boolean
+
+    Public Sub New(Optional ByVal servidor As String = "http://127.0.0.1|9", Optional ByVal carpeta As String = Nothing, Optional ByVal dialogo As Action(Of Form) = Nothing)
+        Borrar = carpeta Is Nothing
         Me.Carpeta = If(carpeta, Path.Combine(Path.GetTempPath(), "syrarel-" & Guid.NewGuid().ToString("N")))
         Directory.CreateDirectory(Me.Carpeta)
         Dim Ajustes As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ConectaCYSALOR-Bratemex.xml"))
         Ajustes = Text.RegularExpressions.Regex.Replace(Ajustes, "<servidor>[^<]*</servidor>", "<servidor>" & servidor & "</servidor>")
         File.WriteAllText(Path.Combine(Me.Carpeta, "ConectaCYSALOR-Bratemex.xml"), Ajustes)
-        If preparar IsNot Nothing Then preparar(Me.Carpeta)
+        If dialogo IsNot Nothing Then Dialogos.Enqueue(dialogo)
         Directory.SetCurrentDirectory(Me.Carpeta)
 
         HiloUI = New Thread(Sub() SyraRel.My.MyApplication.Main(New String() {}))
@@ -51,7 +56,7 @@ Public Class Programa
     ''' <summary>Answers message boxes with OK, noting their text, and hands other modal forms to Dialogos.</summary>
     Private Sub Vigilar()
         Dim Atendidos As New HashSet(Of Form)
-        Do
+        Do Until Fin
             Thread.Sleep(50)
             For Each f As Form In Formularios()
                 If Not f.Visible OrElse Atendidos.Contains(f) OrElse Not f.IsHandleCreated Then Continue For
@@ -103,8 +108,19 @@ Public Class Programa
         control.GetType().GetMethod("On" & nombre, Oculto Or BindingFlags.Public, Nothing, New Type() {argumentos.GetType()}, Nothing).Invoke(control, New Object() {argumentos})
     End Sub
 
+''' <summary>A click on a control, as the mouse raises it.</summary>
+    Public Shared Sub Clic(ByVal control As Control)
+        Evento(control, "Click", EventArgs.Empty)
+    End Sub
+
     Public Shared Sub Tecla(ByVal control As Control, ByVal tecla As Char)
         Evento(control, "KeyPress", New KeyPressEventArgs(tecla))
+    End Sub
+
+    ''' <summary>Enter in a field: its KeyDown, then its KeyPress, as a real key raises them.</summary>
+    Public Shared Sub Enter(ByVal control As Control)
+        Evento(control, "KeyDown", New KeyEventArgs(Keys.Enter))
+        Tecla(control, ChrW(13))
     End Sub
 
     ''' <summary>Types text into a field key by key, through its KeyPress filter.</summary>
@@ -152,14 +168,18 @@ Public Class Programa
     End Property
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Fin = True
+        Vigia.Join()
         If HiloUI.IsAlive Then
             Principal.BeginInvoke(Sub() Principal.Close())
             HiloUI.Join(10000)
         End If
         Directory.SetCurrentDirectory(Inicial)
-        Try
-            Directory.Delete(Carpeta, True)
-        Catch ex As IOException
-        End Try
+        If Borrar Then
+            Try
+                Directory.Delete(Carpeta, True)
+            Catch ex As IOException
+            End Try
+        End If
     End Sub
 End Class

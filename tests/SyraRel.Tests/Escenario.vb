@@ -1,0 +1,104 @@
+' Test helper: the data a job starts from, and the stand-ins of stubs/ started in this process.
+Imports System.Net
+Imports System.Net.Sockets
+
+Public Module Escenario
+
+    Public Const CuitEmpresa As String = "30-71234567-1"
+
+    Public Function PuertoLibre() As Integer
+        Dim Escucha As New TcpListener(IPAddress.Loopback, 0)
+        Escucha.Start()
+        PuertoLibre = CType(Escucha.LocalEndpoint, IPEndPoint).Port
+        Escucha.Stop()
+    End Function
+
+    ''' <summary>The collection server stand-in, with its shipped settings or the ones given.</summary>
+    Public Function Recaudacion(ByRef puerto As Integer, Optional ByVal ajustes As String = Nothing) As ServidorRecaudacion.Servidor
+        puerto = PuertoLibre()
+        Dim Carpeta As String = Path.Combine(Path.GetTempPath(), "recaudacion-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Carpeta)
+        Dim Archivo As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServidorRecaudacion.xml")
+        If ajustes IsNot Nothing Then
+            Archivo = Path.Combine(Carpeta, "ajustes.xml")
+            File.WriteAllText(Archivo, ajustes)
+        End If
+        Recaudacion = New ServidorRecaudacion.Servidor(puerto, Archivo, Carpeta)
+        Recaudacion.Iniciar()
+    End Function
+
+    ''' <summary>
+    ''' The program started on data that an earlier run of it in the same folder loaded, with the
+    ''' collection server given; the server's start-up message counts as already read.
+    ''' </summary>
+    Public Function IniciarCon(ByVal servidor As String, ByVal cargar As Action(Of Programa), Optional ByVal dialogo As Action(Of Form) = Nothing) As Programa
+        Dim Carpeta As String
+        Using Anterior As New Programa()
+            cargar(Anterior)
+            Anterior.Ejecutar("UPDATE Dominios SET DatoNumerico = 1, DatoTexto = 'N' WHERE IdDominio = 'ULTREM'")
+            Carpeta = Anterior.Carpeta
+            Anterior.Borrar = False
+        End Using
+        IniciarCon = New Programa(servidor, Carpeta, dialogo)
+        IniciarCon.Borrar = True
+    End Function
+
+    Public Sub CargarEstudio(ByVal p As Programa)
+        p.Ejecutar("UPDATE Dominios SET DatoTexto = 'ESTUDIO CONTABLE SUR' WHERE IdDominio = 'CONAPE'")
+        p.Ejecutar("UPDATE Dominios SET DatoTexto = 'AV CORRIENTES 1234' WHERE IdDominio = 'CONDOM'")
+        p.Ejecutar("UPDATE Dominios SET DatoTexto = 'CAPITAL' WHERE IdDominio = 'CONLOC'")
+        p.Ejecutar("UPDATE Dominios SET DatoTexto = '011 4555-1234' WHERE IdDominio = 'CONTEL'")
+        p.Ejecutar("UPDATE Dominios SET DatoTexto = 'estudio@contable.example' WHERE IdDominio = 'CONMAIL'")
+    End Sub
+
+    Public Sub CargarEmpresa(ByVal p As Programa, ByVal id As Integer, ByVal cuit As String, Optional ByVal verificada As String = "S")
+        p.Ejecutar("INSERT INTO Empresas VALUES (" & id & ", '" & cuit & "', 'EMPRESA " & id & "', 'CALLE " & id & "', 'LOCALIDAD', 'S', '" & verificada & "')")
+    End Sub
+
+    Public Sub CargarEmpleado(ByVal p As Programa, ByVal id As Integer, ByVal cuil As String, ByVal nombre As String, Optional ByVal afiliado As String = "S", Optional ByVal activo As String = "S")
+        p.Ejecutar("INSERT INTO Empleados (IdEmpleado, Empresa, CUIL, NombreApellido, FechaIngreso, Afiliado, Activo, Sexo, Domicilio, Localidad, Categoria) VALUES (" &
+                   id & ", 1, '" & cuil & "', '" & nombre & "', '20200305', '" & afiliado & "', '" & activo & "', 'M', 'CALLE " & id & "', 'LOCALIDAD', 1)")
+    End Sub
+
+    ''' <summary>A company (id 1) with three active employees, two of them affiliated, and one inactive.</summary>
+    Public Sub CargarEmpresaConEmpleados(ByVal p As Programa)
+        CargarEstudio(p)
+        CargarEmpresa(p, 1, CuitEmpresa)
+        CargarEmpleado(p, 1, "20-11111111-2", "ALVAREZ ANA")
+        CargarEmpleado(p, 2, "20-22222222-3", "BENITEZ BRUNO")
+        CargarEmpleado(p, 3, "20-33333333-4", "CASTRO CARLOS", afiliado:="N")
+        CargarEmpleado(p, 4, "20-44444444-5", "DIAZ DANIEL", activo:="N")
+    End Sub
+
+    ''' <summary>Generar, the first company picked and the period typed and entered, as the user does.</summary>
+    Public Sub AbrirPeriodo(ByVal p As Programa, ByVal periodo As String)
+        p.Hacer(Sub()
+                    p.Principal.ButtonGenerar.PerformClick()
+                    p.Principal.ComboBoxEmpresasGenera.SelectedIndex = -1
+                    p.Principal.ComboBoxEmpresasGenera.SelectedIndex = 0
+                    p.Principal.MaskedTextBoxPeriodo.Text = periodo
+                    Programa.Enter(p.Principal.MaskedTextBoxPeriodo)
+                End Sub)
+    End Sub
+
+    ''' <summary>A row of the grid clicked and its amounts entered through Carga Manual and Grabar.</summary>
+    Public Sub CargarAportes(ByVal p As Programa, ByVal fila As Integer, ByVal remuneracion As String, ByVal aporte As String, ByVal cuota As String, ByVal otros As String)
+        p.Hacer(Sub()
+                    Dim f = p.Principal
+                    f.TabControlGenerar.SelectedTab = f.TabPage2
+                    Programa.Clic(f.ButtonGrabar)
+                    Programa.ClicFila(f.DataGridViewDeclaras, fila)
+                    f.TextBoxRemuneracion.Text = remuneracion
+                    f.TextBoxAporte.Text = aporte
+                    If f.TextBoxCuota.Enabled Then f.TextBoxCuota.Text = cuota
+                    f.TextBoxOtrosConceptos.Text = otros
+                    Programa.Clic(f.ButtonGrabaAportes)
+                End Sub)
+    End Sub
+
+    ''' <summary>The cell of a grid's row by column name.</summary>
+    Public Function Celda(ByVal grilla As DataGridView, ByVal fila As Integer, ByVal columna As String) As Object
+        Return grilla.Rows(fila).Cells(columna).Value
+    End Function
+
+End Module
