@@ -5,6 +5,8 @@ Imports System.Net.Sockets
 Public Module Escenario
 
     Public Const CuitEmpresa As String = "30-71234567-1"
+    ''' <summary>Where the last collection server started keeps what it receives.</summary>
+    Public CarpetaRecaudacion As String
 
     Public Function PuertoLibre() As Integer
         Dim Escucha As New TcpListener(IPAddress.Loopback, 0)
@@ -18,6 +20,7 @@ Public Module Escenario
         puerto = PuertoLibre()
         Dim Carpeta As String = Path.Combine(Path.GetTempPath(), "recaudacion-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Carpeta)
+        CarpetaRecaudacion = Carpeta
         Dim Archivo As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServidorRecaudacion.xml")
         If ajustes IsNot Nothing Then
             Archivo = Path.Combine(Carpeta, "ajustes.xml")
@@ -60,14 +63,14 @@ Public Module Escenario
                    id & ", 1, '" & cuil & "', '" & nombre & "', '20200305', '" & afiliado & "', '" & activo & "', 'M', 'CALLE " & id & "', 'LOCALIDAD', 1)")
     End Sub
 
-    ''' <summary>A company (id 1) with three active employees, two of them affiliated, and one inactive.</summary>
+    ''' <summary>A company (id 1) with three active employees, two of them affiliated, and one inactive not affiliated.</summary>
     Public Sub CargarEmpresaConEmpleados(ByVal p As Programa)
         CargarEstudio(p)
         CargarEmpresa(p, 1, CuitEmpresa)
         CargarEmpleado(p, 1, "20-11111111-2", "ALVAREZ ANA")
         CargarEmpleado(p, 2, "20-22222222-3", "BENITEZ BRUNO")
         CargarEmpleado(p, 3, "20-33333333-4", "CASTRO CARLOS", afiliado:="N")
-        CargarEmpleado(p, 4, "20-44444444-5", "DIAZ DANIEL", activo:="N")
+        CargarEmpleado(p, 4, "20-44444444-5", "DIAZ DANIEL", afiliado:="N", activo:="N")
     End Sub
 
     ''' <summary>Generar, the first company picked and the period typed and entered, as the user does.</summary>
@@ -95,6 +98,20 @@ Public Module Escenario
                     Programa.Clic(f.ButtonGrabaAportes)
                 End Sub)
     End Sub
+
+    ''' <summary>The amounts of the three active employees: 35, 60 and 30 of aporte, cuota and otros.</summary>
+    Public Sub CargarAportesDelPeriodo(ByVal p As Programa)
+        CargarAportes(p, 0, "1000", "20", "10", "5")
+        CargarAportes(p, 1, "2000", "40", "20", "0")
+        CargarAportes(p, 2, "1500", "30", "", "0")
+    End Sub
+
+    ''' <summary>The text of a PDF, as pdftotext reads it.</summary>
+    Public Function TextoPdf(ByVal archivo As String) As String
+        Dim Proceso As Process = Process.Start(New ProcessStartInfo("pdftotext", "-enc UTF-8 -layout """ & archivo & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+        TextoPdf = Proceso.StandardOutput.ReadToEnd()
+        Proceso.WaitForExit()
+    End Function
 
     ''' <summary>The cell of a grid's row by column name.</summary>
     Public Function Celda(ByVal grilla As DataGridView, ByVal fila As Integer, ByVal columna As String) As Object

@@ -36,3 +36,124 @@ Public Class GenerarTests
     End Sub
 
 End Class
+
+Public Class InteresesYEnviosTests
+
+    Private ReadOnly Puerto As Integer
+    Private ReadOnly Servidor As ServidorRecaudacion.Servidor
+
+    Public Sub New()
+        Servidor = Recaudacion(Puerto)
+    End Sub
+
+    Private Function Deposito(ByVal p As Programa) As String
+        Return p.Hacer(Function() p.Principal.LabelTotalIntereses.Text & " " & p.Principal.LabeTotalDeposito.Text)
+    End Function
+
+    <Fact>
+    Public Sub SegundoVencimientoCalculaInteresesYElPrimeroLosSaca()
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
+            AbrirPeriodo(p, "202611")
+            CargarAportesDelPeriodo(p)
+            Assert.Equal("0,00 125,00", Deposito(p))
+            ' 20 days after the first due date, at 3 % a month: 2 % of aporte + cuota + otros.
+            p.Hacer(Sub()
+                        Programa.Clic(p.Principal.RadioButtonSegundoVencimiento)
+                        p.Principal.DateTimePickerSegundoVencimiento.Value = New Date(2026, 12, 30)
+                    End Sub)
+            Assert.Equal(0.7, CDbl(p.Dato("SELECT Intereses AS Valor FROM Declaras WHERE Empleado = 1")), 6)
+            Assert.Equal(1.2, CDbl(p.Dato("SELECT Intereses AS Valor FROM Declaras WHERE Empleado = 2")), 6)
+            Assert.Equal("2,50 127,50", Deposito(p))
+            p.Hacer(Sub() Programa.Clic(p.Principal.RadioButtonPrimerVencimiento))
+            Assert.Equal(0.0, CDbl(p.Dato("SELECT Sum(Intereses) AS Valor FROM Declaras")))
+            Assert.Equal("0,00 125,00", Deposito(p))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GenerarEnviaImprimeElCuponYNumeraLosEnvios()
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
+            AbrirPeriodo(p, "202611")
+            CargarAportesDelPeriodo(p)
+            Dim Cupon As String = Path.Combine(SyraRel.Module1.PathDescargar, "Cupon 30712345671 202611 O.pdf")
+            File.Delete(Cupon)
+            p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))
+            Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
+            Assert.Equal(1L, CLng(p.Dato("SELECT Orden AS Valor FROM Envios WHERE Empresa = 1 AND Periodo = 202611 AND Tipo = 'O'")))
+            Assert.Equal(New Date(2001, 1, 1), p.Dato("SELECT SegundoVencimiento AS Valor FROM Envios"))
+
+            Dim Texto As String = TextoPdf(Cupon)
+            Assert.Contains("30-71234567-1", Texto)
+            Assert.Contains("EMPRESA 1", Texto)
+            Assert.Contains("2026/11", Texto)
+            Assert.Contains("10/12/2026", Texto)
+            Assert.Contains("Depósito: 125,00", Texto)
+            Assert.Contains("Empleados: 3", Texto)
+            Assert.Contains("Afiliados: 2", Texto)
+            ' CUIT, period, deposit in cents and due date, then the check digit of all of them.
+            Dim Codigo As String = "30712345671" & "202611" & "0000012500" & "20261210"
+            Assert.Contains(Codigo & SyraRel.Module1.DigitoVerificador(Codigo), Texto)
+
+            ' The same period sent again is the second sending.
+            p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))
+            Assert.Equal(2L, CLng(p.Dato("SELECT Orden AS Valor FROM Envios")))
+            Assert.Equal(1L, CLng(p.Dato("SELECT Count(*) AS Valor FROM Envios")))
+            File.Delete(Cupon)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeclaracionesInconsistentesDanElCodigoDelServidor()
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, Sub(a)
+                                                             CargarEmpresaConEmpleados(a)
+                                                             a.Ejecutar("UPDATE Dominios SET DatoNumerico = -3 WHERE IdDominio = 'TASINT'")
+                                                         End Sub)
+            AbrirPeriodo(p, "202611")
+            CargarAportesDelPeriodo(p)
+            p.Hacer(Sub()
+                        p.Principal.LabelEmpleadosDeclara.Text = "4"
+                        Programa.Clic(p.Principal.ButtonGeneraDeclara)
+                    End Sub)
+            Assert.EndsWith("Codigo error c005", p.UltimoMensaje)
+            p.Hacer(Sub()
+                        p.Principal.LabelEmpleadosDeclara.Text = "3"
+                        p.Principal.LabelTotalAporte.Text = "89,00"
+                        Programa.Clic(p.Principal.ButtonGeneraDeclara)
+                    End Sub)
+            Assert.EndsWith("Codigo error d002", p.UltimoMensaje)
+            ' A negative rate gives negative interest on the second due date.
+            p.Hacer(Sub()
+                        Programa.Clic(p.Principal.RadioButtonSegundoVencimiento)
+                        p.Principal.DateTimePickerSegundoVencimiento.Value = New Date(2026, 12, 30)
+                        Programa.Clic(p.Principal.ButtonGeneraDeclara)
+                    End Sub)
+            Assert.EndsWith("Codigo error c017", p.UltimoMensaje)
+            Assert.Equal(0L, CLng(p.Dato("SELECT Count(*) AS Valor FROM Envios WHERE Orden > 0")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeclaracionLargaVaEnPartes()
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, Sub(a)
+                                                             CargarEstudio(a)
+                                                             CargarEmpresa(a, 1, CuitEmpresa)
+                                                             For i As Integer = 1 To 10
+                                                                 CargarEmpleado(a, i, "20-1000000" & (i - 1) & "-1", "EMPLEADO NUMERO " & i & " CON UN NOMBRE BASTANTE LARGO")
+                                                             Next
+                                                         End Sub)
+            AbrirPeriodo(p, "202611")
+            For i As Integer = 0 To 9
+                CargarAportes(p, i, "1000", "20", "10", "0")
+            Next
+            p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))
+            Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
+            Dim Recibido As String = File.ReadAllText(Path.Combine(CarpetaRecaudacion, "declaraciones.txt"))
+            Assert.Equal(10, Recibido.Split("{"c).Count(Function(r) r.Contains("CON UN NOMBRE BASTANTE LARGO")))
+            
+        End Using
+    End Sub
+
+    Public Sub Dispose()
+        Servidor.Detener()
+    End Sub
+End Class

@@ -34,6 +34,10 @@ Public Class Programa
         File.WriteAllText(Path.Combine(Me.Carpeta, "ConectaCYSALOR-Bratemex.xml"), Ajustes)
         If dialogo IsNot Nothing Then Dialogos.Enqueue(dialogo)
         Directory.SetCurrentDirectory(Me.Carpeta)
+        ' The PDFs the program opens go to xdg-open, which under Xvfb has no viewer: a mailcap
+        ' rule of the test's own views them with "true".
+        File.WriteAllText(Path.Combine(Me.Carpeta, "mailcap"), "application/pdf; true %s" & vbLf)
+        Environment.SetEnvironmentVariable("MAILCAPS", Path.Combine(Me.Carpeta, "mailcap"))
 
         HiloUI = New Thread(Sub() SyraRel.My.MyApplication.Main(New String() {}))
         HiloUI.SetApartmentState(ApartmentState.STA)
@@ -43,6 +47,9 @@ Public Class Programa
         Principal = Esperar(Function() Formularios().OfType(Of SyraRel.FormPrincipal)().FirstOrDefault(Function(f) f.Visible))
         ' The start-up check of the collection server is over once the status bar has changed.
         Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service"))
+        ' Under the test host the start-up folder is the SDK's: the files the program writes go to
+        ' the working folder, as they go to the folder chosen in FormActualizaciones.
+        Hacer(Sub() SyraRel.Module1.PathDescargar = Me.Carpeta)
     End Sub
 
     Private Shared Function Formularios() As Form()
