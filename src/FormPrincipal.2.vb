@@ -503,7 +503,7 @@ Partial Public Class FormPrincipal
 
     Private Sub PreparaGroupBoxEmpresa()
 
-        ' The combo shows "CUIT - name" and returns IdEmpresa; clearing Text leaves nothing
+        ' The combo shows "CUIT - name" and returns IdEmpresa; no item selected leaves nothing
         ' displayed after the bind.
         cmd = New SqlServerCe.SqlCeCommand("SELECT CUIT + ' - ' + Descripcion AS DescriEmpresa, IdEmpresa FROM Empresas ORDER BY Descripcion", conn)
         rs = cmd.ExecuteResultSet(ResultSetOptions.Updatable)
@@ -511,7 +511,7 @@ Partial Public Class FormPrincipal
         ComboBoxEmpresasEmpresas.DataSource = rs.ResultSetView
         ComboBoxEmpresasEmpresas.DisplayMember = "DescriEmpresa"
         ComboBoxEmpresasEmpresas.ValueMember = "IdEmpresa"
-        ComboBoxEmpresasEmpresas.Text = ""
+        ComboBoxEmpresasEmpresas.SelectedIndex = -1
 
         MaskedTextBoxCuitAlta.Text = ""
         MaskedTextBoxCuitAlta.Visible = False
@@ -540,7 +540,7 @@ Partial Public Class FormPrincipal
         ComboBoxEmpresasGenera.DataSource = rs.ResultSetView
         ComboBoxEmpresasGenera.DisplayMember = "DescriEmpresa"
         ComboBoxEmpresasGenera.ValueMember = "IdEmpresa"
-        ComboBoxEmpresasGenera.Text = ""
+        ComboBoxEmpresasGenera.SelectedIndex = -1
         ComboBoxEmpresasGenera.Visible = True
 
         MaskedTextBoxPeriodo.Text = ""
@@ -595,7 +595,7 @@ Partial Public Class FormPrincipal
         ComboBoxEmpresasEmpleados.DataSource = rs.ResultSetView
         ComboBoxEmpresasEmpleados.DisplayMember = "DescriEmpresa"
         ComboBoxEmpresasEmpleados.ValueMember = "IdEmpresa"
-        ComboBoxEmpresasEmpleados.Text = ""
+        ComboBoxEmpresasEmpleados.SelectedIndex = -1
 
         ComboBoxEmpresasEmpleados.Visible = True
         LabelCUITEmpleados.Visible = False

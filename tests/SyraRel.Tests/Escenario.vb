@@ -77,7 +77,6 @@ Public Module Escenario
     Public Sub AbrirPeriodo(ByVal p As Programa, ByVal periodo As String)
         p.Hacer(Sub()
                     p.Principal.ButtonGenerar.PerformClick()
-                    p.Principal.ComboBoxEmpresasGenera.SelectedIndex = -1
                     p.Principal.ComboBoxEmpresasGenera.SelectedIndex = 0
                     p.Principal.MaskedTextBoxPeriodo.Text = periodo
                     Programa.Enter(p.Principal.MaskedTextBoxPeriodo)
