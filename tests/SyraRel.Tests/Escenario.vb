@@ -46,6 +46,22 @@ Public Module Escenario
         IniciarCon.Borrar = True
     End Function
 
+''' <summary>A test certificate for the WSAA login, made once, as the README tells: legacy PKCS#12.</summary>
+    Public ReadOnly Property Certificado As String
+        Get
+            Static Archivo As String
+            If Archivo Is Nothing Then
+                Dim Carpeta As String = Path.Combine(Path.GetTempPath(), "certificado-" & Guid.NewGuid().ToString("N"))
+                Directory.CreateDirectory(Carpeta)
+                Dim Proceso As Process = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""openssl req -x509 -newkey rsa:2048 -keyout k.pem -out c.pem -days 30 -nodes -subj '/CN=syrarel/serialNumber=CUIT 20000000001' && openssl pkcs12 -export -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -in c.pem -inkey k.pem -out p12-cyravia.p12 -passout pass:CERT_PASSWORD""") With {.UseShellExecute = False, .WorkingDirectory = Carpeta, .RedirectStandardError = True})
+                Proceso.StandardError.ReadToEnd()
+                Proceso.WaitForExit()
+                Archivo = Path.Combine(Carpeta, "p12-cyravia.p12")
+            End If
+            Return Archivo
+        End Get
+    End Property
+
     Public Sub CargarEstudio(ByVal p As Programa)
         p.Ejecutar("UPDATE Dominios SET DatoTexto = 'ESTUDIO CONTABLE SUR' WHERE IdDominio = 'CONAPE'")
         p.Ejecutar("UPDATE Dominios SET DatoTexto = 'AV CORRIENTES 1234' WHERE IdDominio = 'CONDOM'")

@@ -38,6 +38,7 @@ Public Class GenerarTests
 End Class
 
 Public Class InteresesYEnviosTests
+    Implements IDisposable
 
     Private ReadOnly Puerto As Integer
     Private ReadOnly Servidor As ServidorRecaudacion.Servidor
@@ -153,7 +154,135 @@ Public Class InteresesYEnviosTests
         End Using
     End Sub
 
-    Public Sub Dispose()
+    Public Sub Dispose() Implements IDisposable.Dispose
         Servidor.Detener()
     End Sub
+End Class
+
+Public Class CargaTests
+    Implements IDisposable
+
+    Private ReadOnly Puerto As Integer
+    Private ReadOnly Servidor As ServidorRecaudacion.Servidor
+
+    Public Sub New()
+        Servidor = Recaudacion(Puerto)
+    End Sub
+
+    <Fact>
+    Public Sub CalculaPorcentajeLlenaAporteYCuotaYSeConserva()
+        Dim Carpeta As String
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
+            p.Borrar = False
+            Carpeta = p.Carpeta
+            AbrirPeriodo(p, "202611")
+            Dim f = p.Principal
+            p.Hacer(Sub()
+                        Programa.Clic(f.CheckBoxCalculaPorcentaje)
+                        f.TabControlGenerar.SelectedTab = f.TabPage2
+                        Programa.Clic(f.ButtonGrabar)
+                        Programa.ClicFila(f.DataGridViewDeclaras, 0)
+                        f.TextBoxRemuneracion.Text = "1500"
+                        Programa.Evento(f.TextBoxRemuneracion, "LostFocus", EventArgs.Empty)
+                        Assert.Equal("30,00|15,00", f.TextBoxAporte.Text & "|" & f.TextBoxCuota.Text)
+                        ' Not affiliated: no union fee.
+                        Programa.ClicFila(f.DataGridViewDeclaras, 2)
+                        f.TextBoxRemuneracion.Text = "1000"
+                        Programa.Evento(f.TextBoxRemuneracion, "LostFocus", EventArgs.Empty)
+                        Assert.Equal("20,00|", f.TextBoxAporte.Text & "|" & f.TextBoxCuota.Text)
+                        ' An aporte under the control value is warned of when the field is left.
+                        f.TextBoxAporte.Text = "5"
+                        Programa.Evento(f.TextBoxAporte, "LostFocus", EventArgs.Empty)
+                    End Sub)
+            Assert.Equal("El aporte no puede ser menor a 20,00", p.UltimoMensaje)
+            Assert.Equal("S", p.Dato("SELECT DatoTexto AS Valor FROM Dominios WHERE IdDominio = 'PORAUT'"))
+        End Using
+        Using p As New Programa("http://127.0.0.1|" & Puerto, Carpeta)
+            p.Borrar = True
+            p.Hacer(Sub()
+                        p.Principal.ButtonGenerar.PerformClick()
+                        Assert.True(p.Principal.CheckBoxCalculaPorcentaje.Checked)
+                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopiaLosImportesDeOtroPeriodo()
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
+            AbrirPeriodo(p, "202611")
+            CargarAportesDelPeriodo(p)
+            p.Hacer(Sub() p.Principal.ButtonCancelarGenera.PerformClick())
+            AbrirPeriodo(p, "202612")
+            Dim f = p.Principal
+            p.Hacer(Sub()
+                        f.TabControlGenerar.SelectedTab = f.TabPage2
+                        Programa.Clic(f.ButtonCopiar)
+                        f.MaskedTextBoxPeriodoCopia.Text = "2026"
+                        Programa.Clic(f.ButtonConfirmaCopia)
+                    End Sub)
+            Assert.Equal("Ingrese el período a copiar", p.UltimoMensaje)
+            p.Hacer(Sub()
+                        f.MaskedTextBoxPeriodoCopia.Text = "202611"
+                        Programa.Clic(f.ButtonConfirmaCopia)
+                        Assert.False(f.PanelCopiaPeriodo.Visible)
+                        Assert.Equal("90,00", f.LabelTotalAporte.Text)
+                        Assert.Equal("125,00", f.LabeTotalDeposito.Text)
+                    End Sub)
+            Assert.Equal(2000.0, CDbl(p.Dato("SELECT Remuneracion AS Valor FROM Declaras WHERE Periodo = 202612 AND Empleado = 2")))
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Servidor.Detener()
+    End Sub
+End Class
+
+Public Class MensajesTests
+
+    <Fact>
+    Public Sub MensajeNuevoSeMuestraYNoMostrarloMasSeGuarda()
+        Dim Puerto As Integer
+        Dim Servidor = Recaudacion(Puerto)
+        Dim Leido As String = Nothing
+        Dim Carpeta As String
+        Using p As New Programa("http://127.0.0.1|" & Puerto, dialogo:=Sub(f)
+                                                                          Dim m = CType(f, SyraRel.FormMensajes)
+                                                                          Leido = m.TextBoxFechaMensaje.Text & "|" & m.TextBoxMensaje.Text
+                                                                          m.ButtonGeneraCierra.PerformClick()
+                                                                      End Sub)
+            p.Borrar = False
+            Carpeta = p.Carpeta
+            Programa.Esperar(Function() p.Dato("SELECT DatoNumerico AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'") = 1)
+            Assert.Equal("01/12/2026|Bienvenido. Período a declarar: noviembre 2026" & vbCrLf & vbLf & "Recuerde verificar los datos del estudio.", Leido)
+            Assert.Equal("Servidor de recaudación en línea / Ult Ver : 01/12/2026", p.Hacer(Function() p.Principal.ToolStripStatusLabel1.Text))
+        End Using
+        ' Read, it shows again until "No mostrar nuevamente" is checked.
+        Using p As New Programa("http://127.0.0.1|" & Puerto, Carpeta, Sub(f)
+                                                                           Dim m = CType(f, SyraRel.FormMensajes)
+                                                                           m.CheckBoxNoMostrar.Checked = True
+                                                                           m.ButtonGeneraCierra.PerformClick()
+                                                                       End Sub)
+            p.Borrar = True
+            Programa.Esperar(Function() p.Dato("SELECT DatoTexto AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'") = "N")
+            Assert.Empty(p.Dialogos)
+        End Using
+        Servidor.Detener()
+    End Sub
+
+    <Fact>
+    Public Sub VersionMinimaMayorBloqueaLosPaneles()
+        Dim Ajustes As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServidorRecaudacion.xml")).Replace("version=""1.0.0.0""", "version=""9.0.0.0""")
+        Dim Puerto As Integer
+        Dim Servidor = Recaudacion(Puerto, Ajustes)
+        Using p As New Programa("http://127.0.0.1|" & Puerto)
+            Programa.Esperar(Function() p.UltimoMensaje IsNot Nothing)
+            Assert.StartsWith("Debe actualizar la versión, no tiene la mínima requerida 9.0.0.0", p.UltimoMensaje)
+            p.Hacer(Sub()
+                        Assert.False(p.Principal.UltraExplorerBarContainerControl1.Enabled)
+                        Assert.False(p.Principal.UltraExplorerBarContainerControl2.Enabled)
+                    End Sub)
+        End Using
+        Servidor.Detener()
+    End Sub
+
 End Class

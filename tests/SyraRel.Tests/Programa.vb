@@ -25,12 +25,13 @@ Public Class Programa
     ''' <summary>Whether Dispose deletes the working folder (by default, when this run made it).</summary>
     Public Borrar As Boolean
 
-    Public Sub New(Optional ByVal servidor As String = "http://127.0.0.1|9", Optional ByVal carpeta As String = Nothing, Optional ByVal dialogo As Action(Of Form) = Nothing)
+    Public Sub New(Optional ByVal servidor As String = "http://127.0.0.1|9", Optional ByVal carpeta As String = Nothing, Optional ByVal dialogo As Action(Of Form) = Nothing, Optional ByVal afip As String = "http://127.0.0.1:9")
         Borrar = carpeta Is Nothing
         Me.Carpeta = If(carpeta, Path.Combine(Path.GetTempPath(), "syrarel-" & Guid.NewGuid().ToString("N")))
         Directory.CreateDirectory(Me.Carpeta)
         Dim Ajustes As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ConectaCYSALOR-Bratemex.xml"))
         Ajustes = Text.RegularExpressions.Regex.Replace(Ajustes, "<servidor>[^<]*</servidor>", "<servidor>" & servidor & "</servidor>")
+        Ajustes = Ajustes.Replace("http://127.0.0.1:8087", afip)
         File.WriteAllText(Path.Combine(Me.Carpeta, "ConectaCYSALOR-Bratemex.xml"), Ajustes)
         If dialogo IsNot Nothing Then Dialogos.Enqueue(dialogo)
         Directory.SetCurrentDirectory(Me.Carpeta)
@@ -39,14 +40,17 @@ Public Class Programa
         File.WriteAllText(Path.Combine(Me.Carpeta, "mailcap"), "application/pdf; true %s" & vbLf)
         Environment.SetEnvironmentVariable("MAILCAPS", Path.Combine(Me.Carpeta, "mailcap"))
 
+        Dim Anteriores As Form() = Formularios()
         HiloUI = New Thread(Sub() SyraRel.My.MyApplication.Main(New String() {}))
         HiloUI.SetApartmentState(ApartmentState.STA)
+        HiloUI.IsBackground = True
         HiloUI.Start()
         Vigia = New Thread(AddressOf Vigilar) With {.IsBackground = True}
         Vigia.Start()
-        Principal = Esperar(Function() Formularios().OfType(Of SyraRel.FormPrincipal)().FirstOrDefault(Function(f) f.Visible))
-        ' The start-up check of the collection server is over once the status bar has changed.
-        Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service"))
+        Principal = Esperar(Function() Formularios().OfType(Of SyraRel.FormPrincipal)().FirstOrDefault(Function(f) f.Visible And Not Anteriores.Contains(f)))
+        ' The start-up check of the collection server is over once the status bar has changed, or
+        ' the version check has disabled the panels.
+        Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service" Or Not Principal.UltraExplorerBarContainerControl1.Enabled))
         ' Under the test host the start-up folder is the SDK's: the files the program writes go to
         ' the working folder, as they go to the folder chosen in FormActualizaciones.
         Hacer(Sub() SyraRel.Module1.PathDescargar = Me.Carpeta)
