@@ -399,6 +399,8 @@ Partial Public Class FormPrincipal
     End Sub
 
     Private Sub ComboBoxSheet_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxSheet.SelectedIndexChanged
+        ' Clearing the list of a workbook opened before leaves no sheet picked.
+        If ComboBoxSheet.SelectedIndex < 0 Then Exit Sub
         SheetBejerman = ComboBoxSheet.Text
         objXLWs = objXLWb.Worksheets(SheetBejerman)
         objRange = objXLWs.UsedRange

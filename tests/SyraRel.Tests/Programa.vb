@@ -69,6 +69,8 @@ Public Class Programa
         Dim Atendidos As New HashSet(Of Form)
         Do Until Fin
             Thread.Sleep(50)
+            ' A dialog shown again (Mono keeps one form per file dialog) is answered again.
+            Atendidos.RemoveWhere(Function(a) Not a.Visible)
             For Each f As Form In Formularios()
                 If Not f.Visible OrElse Atendidos.Contains(f) OrElse Not f.IsHandleCreated Then Continue For
                 If f.GetType().Name = "MessageBoxForm" Then
@@ -88,11 +90,17 @@ Public Class Programa
 
     ''' <summary>Runs a step on the UI thread, as the user's action would, and returns its result.</summary>
     Public Function Hacer(Of T)(ByVal paso As Func(Of T)) As T
-        Return CType(Principal.Invoke(paso), T)
+        Dim Pedido As IAsyncResult = Principal.BeginInvoke(paso)
+        ' A step left waiting on a dialog nobody answers fails instead of hanging the run.
+        If Not Pedido.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("el paso no terminó")
+        Return CType(Principal.EndInvoke(Pedido), T)
     End Function
 
     Public Sub Hacer(ByVal paso As Action)
-        Principal.Invoke(paso)
+        Hacer(Function()
+                  paso()
+                  Return True
+              End Function)
     End Sub
 
     Public Shared Function Esperar(Of T)(ByVal condicion As Func(Of T), Optional ByVal segundos As Integer = 20) As T
