@@ -49,8 +49,8 @@ Public Class Programa
         Vigia.Start()
         Principal = Esperar(Function() Formularios().OfType(Of SyraRel.FormPrincipal)().FirstOrDefault(Function(f) f.Visible And Not Anteriores.Contains(f)))
         ' The start-up check of the collection server is over once the status bar has changed, or
-        ' the version check has disabled the panels.
-        Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service" Or Not Principal.UltraExplorerBarContainerControl1.Enabled))
+        ' the version check has disabled the panels (no message box holding the form then).
+        Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service" Or (Principal.Enabled And Not Principal.UltraExplorerBarContainerControl1.Enabled)))
         ' Under the test host the start-up folder is the SDK's: the files the program writes go to
         ' the working folder, as they go to the folder chosen in FormActualizaciones.
         Hacer(Sub() SyraRel.Module1.PathDescargar = Me.Carpeta)
