@@ -189,7 +189,7 @@ Public Class Programa
     Public Sub Dispose() Implements IDisposable.Dispose
         Fin = True
         Vigia.Join()
-        If HiloUI.IsAlive Then
+        If HiloUI.IsAlive And Not Principal.IsDisposed Then
             Principal.BeginInvoke(Sub() Principal.Close())
             HiloUI.Join(10000)
         End If
