@@ -62,7 +62,7 @@ Public Class Servidor
                 File.AppendAllText(Archivo, Cuit & "|" & q("nombre_id") & "|" & q("domicilio_id") & "|" & q("localidad_id") & "|" & Trim(q("estudiocontable")) & vbLf)
                 Return "ok"
             Case "/declara20"
-                Return Declarar(q, q("datos"))
+                Return Declarar(ruta, q, q("datos"))
             Case "/iniciarpartsdd"
                 Partes(q("cuit") & "|" & q("periodo") & "|" & q("envio")) = ""
                 Return "ok"
@@ -77,24 +77,25 @@ Public Class Servidor
                 ' A piece may have cut a "%20" in two: the joined text is decoded once more.
                 Dim Datos As String = Replace(Partes(Clave), "%20", " ")
                 Partes.Remove(Clave)
-                Return Declarar(q, Datos)
+                Return Declarar(ruta, q, Datos)
         End Select
         Return "no existe"
     End Function
 
     ''' <summary>
-    ''' Checks a declaration against the totals sent with it and stores it: one record per
+    ''' Checks a declaration against the totals sent with it and stores it, with the path it came
+    ''' by: one record per
     ''' employee, "{" between records, 12 fields split by "|", amounts in cents (field 9 the aporte,
     ''' field 12 the interest).
     ''' </summary>
-    Private Function Declarar(ByVal q As Specialized.NameValueCollection, ByVal datos As String) As String
+    Private Function Declarar(ByVal ruta As String, ByVal q As Specialized.NameValueCollection, ByVal datos As String) As String
         Dim Registros As String() = Split(datos, "{").Where(Function(r) Trim(r) <> "").ToArray()
         If Registros.Length <> Val(q("canemp")) Then Return "can emp dif"
         Dim Campos As String()() = Registros.Select(Function(r) Split(r, "|")).ToArray()
         If Campos.Any(Function(c) c.Length < 12) Then Return "datos incompletos"
         If Campos.Sum(Function(c) Val(c(8))) <> Math.Round(Val(Replace(q("aporteemp"), ",", "."))) Then Return "dif el monto de aportes"
         If Campos.Any(Function(c) Val(c(11)) < 0) Then Return "int negativos"
-        File.AppendAllText(Path.Combine(CarpetaDatos, "declaraciones.txt"), String.Join("|", q("cuit"), q("periodo"), q("tipo"), q("orden"), q("fechavencimiento")) & "|" & Registros.Length & "{" & String.Join("{", Registros) & vbLf)
+        File.AppendAllText(Path.Combine(CarpetaDatos, "declaraciones.txt"), String.Join("|", ruta, q("cuit"), q("periodo"), q("tipo"), q("orden"), q("fechavencimiento")) & "|" & Registros.Length & "{" & String.Join("{", Registros) & vbLf)
         Return "ok"
     End Function
 End Class

@@ -138,18 +138,21 @@ Public Class InteresesYEnviosTests
         Using p = IniciarCon("http://127.0.0.1|" & Puerto, Sub(a)
                                                              CargarEstudio(a)
                                                              CargarEmpresa(a, 1, CuitEmpresa)
-                                                             For i As Integer = 1 To 10
-                                                                 CargarEmpleado(a, i, "20-1000000" & (i - 1) & "-1", "EMPLEADO NUMERO " & i & " CON UN NOMBRE BASTANTE LARGO")
+                                                             ' Four employees with long names and addresses: more than one piece.
+                                                             For i As Integer = 1 To 4
+                                                                 CargarEmpleado(a, i, "20-1000000" & i & "-1", "EMPLEADO NUMERO " & i & " CON UN NOMBRE BASTANTE LARGO")
+                                                                 a.Ejecutar("UPDATE Empleados SET Domicilio = '" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 12)) & "', Localidad = '" & String.Concat(Enumerable.Repeat("LOCALIDAD LEJANA ", 12)) & "' WHERE IdEmpleado = " & i)
                                                              Next
                                                          End Sub)
             AbrirPeriodo(p, "202611")
-            For i As Integer = 0 To 9
+            For i As Integer = 0 To 3
                 CargarAportes(p, i, "1000", "20", "10", "0")
             Next
             p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))
             Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
             Dim Recibido As String = File.ReadAllText(Path.Combine(CarpetaRecaudacion, "declaraciones.txt"))
-            Assert.Equal(10, Recibido.Split("{"c).Count(Function(r) r.Contains("CON UN NOMBRE BASTANTE LARGO")))
+            Assert.StartsWith("/declaralarge20|30-71234567-1|202611|O|1|", Recibido)
+            Assert.Equal(4, Recibido.Split("{"c).Count(Function(r) r.Contains("CON UN NOMBRE BASTANTE LARGO|M|" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 12)).Trim())))
             
         End Using
     End Sub

@@ -20,9 +20,32 @@ Public Class InicioTests
                         Assert.True(Procesos.Top > Datos.Bottom)
                         ' The firm data are missing: the panels that need them answer with the firm-data message.
                         p.Principal.ButtonEmpresas.PerformClick()
-                        Assert.False(p.Principal.GroupBoxEmpresa.Visible)
+                        p.Principal.ButtonEmpleados.PerformClick()
+                        p.Principal.ButtonGenerar.PerformClick()
+                        Assert.False(p.Principal.GroupBoxEmpresa.Visible Or p.Principal.GroupBoxEmpleados.Visible Or p.Principal.GroupBoxGeneracion.Visible)
+                        p.Principal.ButtonDatosConta.PerformClick()
+                        Assert.True(p.Principal.GroupBoxEstudioContable.Visible)
                     End Sub)
+            Assert.Equal(3, p.Mensajes.Count)
             Assert.StartsWith("Los datos del estudio contable", p.UltimoMensaje)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BaseAnteriorRecibeLoQueLeFalta()
+        Dim Carpeta As String
+        Using p As New Programa()
+            p.Ejecutar("ALTER TABLE Envios DROP COLUMN Orden")
+            p.Ejecutar("DELETE FROM Dominios WHERE IdDominio = 'TASINT'")
+            p.Ejecutar("INSERT INTO Envios (Empresa, Periodo, Tipo) VALUES (1, 202611, 'O')")
+            Carpeta = p.Carpeta
+            p.Borrar = False
+        End Using
+        Using p As New Programa(carpeta:=Carpeta)
+            p.Borrar = True
+            Assert.Equal(1L, p.Dato("SELECT Count(Empresa) AS Valor FROM Envios WHERE Orden IS NULL"))
+            Assert.Equal(3.0, CDbl(p.Dato("SELECT DatoNumerico AS Valor FROM Dominios WHERE IdDominio = 'TASINT'")))
+            Assert.Equal("3,00", p.Hacer(Function() p.Principal.LabelTasa.Text))
         End Using
     End Sub
 

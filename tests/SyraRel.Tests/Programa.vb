@@ -72,18 +72,24 @@ Public Class Programa
             ' A dialog shown again (Mono keeps one form per file dialog) is answered again.
             Atendidos.RemoveWhere(Function(a) Not a.Visible)
             For Each f As Form In Formularios()
-                If Not f.Visible OrElse Atendidos.Contains(f) OrElse Not f.IsHandleCreated Then Continue For
-                If f.GetType().Name = "MessageBoxForm" Then
-                    Atendidos.Add(f)
-                    SyncLock Mensajes
-                        Mensajes.Add(CStr(f.GetType().GetField("msgbox_text", Oculto).GetValue(f)))
-                    End SyncLock
-                    f.BeginInvoke(Sub() f.DialogResult = DialogResult.OK)
-                ElseIf f.Modal AndAlso Dialogos.Count > 0 Then
-                    Atendidos.Add(f)
-                    Dim Accion As Action(Of Form) = Dialogos.Dequeue()
-                    f.BeginInvoke(Sub() Accion(f))
-                End If
+                Try
+                    If Not f.Visible OrElse Not f.IsHandleCreated Then Continue For
+                    If f.GetType().Name = "MessageBoxForm" Then
+                        ' Its text is noted once; it is answered until it closes (an answer given
+                        ' before its modal loop starts is lost).
+                        If Atendidos.Add(f) Then
+                            SyncLock Mensajes
+                                Mensajes.Add(CStr(f.GetType().GetField("msgbox_text", Oculto).GetValue(f)))
+                            End SyncLock
+                        End If
+                        f.BeginInvoke(Sub() f.DialogResult = DialogResult.OK)
+                    ElseIf f.Modal AndAlso Dialogos.Count > 0 AndAlso Atendidos.Add(f) Then
+                        Dim Accion As Action(Of Form) = Dialogos.Dequeue()
+                        f.BeginInvoke(Sub() Accion(f))
+                    End If
+                Catch ex As InvalidOperationException
+                    ' The form closed meanwhile.
+                End Try
             Next
         Loop
     End Sub
