@@ -1,5 +1,19 @@
 Imports System.Reflection
 
+<Assembly: TestCollectionOrderer("SyraRel.Tests.ActualizacionesAlFinal", "SyraRel.Tests")>
+
+''' <summary>
+''' Under Mono, Application.Exit from a dialog (as FormActualizaciones does) leaves that thread's
+''' message loop running with no forms, and it slows the programs started after it: it runs last.
+''' </summary>
+Public Class ActualizacionesAlFinal
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal colecciones As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return colecciones.OrderBy(Function(c) c.DisplayName.EndsWith(".ActualizacionesTests"))
+    End Function
+End Class
+
 Public Class ActualizacionesTests
 
     <Fact>

@@ -22,6 +22,7 @@ Public Class Programa
     Private ReadOnly Inicial As String = Directory.GetCurrentDirectory()
     Private Fin As Boolean
 
+
     ''' <summary>Whether Dispose deletes the working folder (by default, when this run made it).</summary>
     Public Borrar As Boolean
 
