@@ -331,7 +331,7 @@ Partial Public Class FormPrincipal
     ''' <summary>
     ''' Reads a text file of contributions into the Declaras rows of the period on screen: the CUIL
     ''' is the first field and the four amounts start at field PrimerImporte. Lines whose CUIL is not
-    ''' an employee of the company are skipped and listed at the end.
+    ''' an employee of the company, or that lack fields, are skipped and listed at the end.
     ''' </summary>
     Private Sub ImportarAportes(ByVal Separador As String, ByVal PrimerImporte As Integer)
         Dim Linea As String
@@ -357,7 +357,7 @@ Partial Public Class FormPrincipal
         End Try
         CargarGrillaDeclara()
         If Omitidos <> "" Then
-            MsgBox("No se importaron estas líneas, su CUIL no es de un empleado de la empresa:" & Omitidos)
+            MsgBox("No se importaron estas líneas, su CUIL no es de un empleado de la empresa o les faltan datos:" & Omitidos)
         End If
     End Sub
 

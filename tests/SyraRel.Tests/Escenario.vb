@@ -2,6 +2,22 @@
 Imports System.Net
 Imports System.Net.Sockets
 
+''' <summary>A test class whose tests talk to the collection server stand-in, started for each test.</summary>
+Public MustInherit Class ConRecaudacion
+    Implements IDisposable
+
+    Protected ReadOnly Puerto As Integer
+    Protected ReadOnly Servidor As ServidorRecaudacion.Servidor
+
+    Protected Sub New()
+        Servidor = Recaudacion(Puerto)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Servidor.Detener()
+    End Sub
+End Class
+
 Public Module Escenario
 
     Public Const CuitEmpresa As String = "30-71234567-1"

@@ -1,9 +1,8 @@
 Public Class GenerarTests
+    Inherits ConRecaudacion
 
     <Fact>
     Public Sub PeriodoTraeVencimientosYEmpleadosActivos()
-        Dim Puerto As Integer
-        Dim Servidor = Recaudacion(Puerto)
         Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
             AbrirPeriodo(p, "202611")
             p.Hacer(Sub()
@@ -32,20 +31,12 @@ Public Class GenerarTests
             AbrirPeriodo(p, "203001")
             Assert.Equal("No existen fechas para el periodo indicado", p.UltimoMensaje)
         End Using
-        Servidor.Detener()
     End Sub
 
 End Class
 
 Public Class InteresesYEnviosTests
-    Implements IDisposable
-
-    Private ReadOnly Puerto As Integer
-    Private ReadOnly Servidor As ServidorRecaudacion.Servidor
-
-    Public Sub New()
-        Servidor = Recaudacion(Puerto)
-    End Sub
+    Inherits ConRecaudacion
 
     Private Function Deposito(ByVal p As Programa) As String
         Return p.Hacer(Function() p.Principal.LabelTotalIntereses.Text & " " & p.Principal.LabeTotalDeposito.Text)
@@ -156,21 +147,10 @@ Public Class InteresesYEnviosTests
             
         End Using
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Servidor.Detener()
-    End Sub
 End Class
 
 Public Class CargaTests
-    Implements IDisposable
-
-    Private ReadOnly Puerto As Integer
-    Private ReadOnly Servidor As ServidorRecaudacion.Servidor
-
-    Public Sub New()
-        Servidor = Recaudacion(Puerto)
-    End Sub
+    Inherits ConRecaudacion
 
     <Fact>
     Public Sub CalculaPorcentajeLlenaAporteYCuotaYSeConserva()
@@ -233,10 +213,6 @@ Public Class CargaTests
                     End Sub)
             Assert.Equal(2000.0, CDbl(p.Dato("SELECT Remuneracion AS Valor FROM Declaras WHERE Periodo = 202612 AND Empleado = 2")))
         End Using
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Servidor.Detener()
     End Sub
 End Class
 

@@ -1,14 +1,7 @@
 Imports System.IO.Compression
 
 Public Class ImportacionesTests
-    Implements IDisposable
-
-    Private ReadOnly Puerto As Integer
-    Private ReadOnly Servidor As ServidorRecaudacion.Servidor
-
-    Public Sub New()
-        Servidor = Recaudacion(Puerto)
-    End Sub
+    Inherits ConRecaudacion
 
     ''' <summary>The period opened, a file chosen and the import button of Detalle Empleados clicked.</summary>
     Private Sub Importar(ByVal p As Programa, ByVal boton As Func(Of SyraRel.FormPrincipal, Button), ByVal archivo As String)
@@ -115,9 +108,5 @@ Public Class ImportacionesTests
                           If(TypeOf v Is String, " t=""inlineStr""><is><t>" & v & "</t></is></c>", "><v>" & v & "</v></c>"))) & "</row>")) & "</sheetData></worksheet>")
             Next
         End Using
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Servidor.Detener()
     End Sub
 End Class
