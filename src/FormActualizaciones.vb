@@ -67,7 +67,7 @@ Public Class FormActualizaciones
     Private Sub ButtonAyuda_Click(sender As Object, e As EventArgs) Handles ButtonAyuda.Click
         ' The path is built from PathDescargar, so it points into the folder chosen for
         ' downloading.
-        Process.Start(PathDescargar & "\Ayuda Gualeguay.pdf")
+        AbrirDocumento(PathDescargar & "\Ayuda Gualeguay.pdf")
     End Sub
 
     Private Sub FormActualizaciones_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -757,6 +757,8 @@ Partial Public Class FormPrincipal
             If rdrEmpresa.Read() Then
                 IdEmpresa = ComboBoxEmpresasEmpresas.SelectedValue
                 MaskedTextBoxCuitAlta.Text = rdrEmpresa.Item("CUIT")
+                ' Modificar stores CUITVerificado: the company's own flag, until its CUIT is checked again.
+                CUITVerificado = (rdrEmpresa.Item("Verificada") = "S")
                 ' Companies saved as unverified have their CUIT checked again each time they are
                 ' opened; a failure only shows a message and the stored flag is not changed here.
                 If rdrEmpresa.Item("Verificada") = "N" Then

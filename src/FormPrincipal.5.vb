@@ -492,12 +492,13 @@ Partial Public Class FormPrincipal
 
     ''' <summary>
     ''' True only when the 11 digits (dashes removed) pass DigitoVerificador and AFIP's padron answers
-    ''' for them; that answer is kept in PersonaAFIP. With Modo "V" a pass also marks the company
-    ''' loaded in IdEmpresa as verified.
+    ''' for them; that answer is kept in PersonaAFIP and the result in CUITVerificado. With Modo "V"
+    ''' a pass also marks the company loaded in IdEmpresa as verified.
     ''' </summary>
     Private Function VerificarCUIT(ByVal CUIT As String, ByVal Modo As String) As Boolean
         Dim CUITNumero As String = Replace(CUIT, "-", "")
         VerificarCUIT = False
+        CUITVerificado = False
         PersonaAFIP = Nothing
         If Len(CUITNumero) <> 11 Or Not IsNumeric(CUITNumero) Then Exit Function
         If DigitoVerificador(Mid(CUITNumero, 1, 10)) <> CInt(Mid(CUITNumero, 11, 1)) Then Exit Function
@@ -505,6 +506,7 @@ Partial Public Class FormPrincipal
         PersonaAFIP = ObtenerDatosAFIP(CLng(CUITNumero))
         If IsNothing(PersonaAFIP) Then Exit Function
         VerificarCUIT = True
+        CUITVerificado = True
 
         If Modo = "V" Then
             myTrans = conn.BeginTransaction()

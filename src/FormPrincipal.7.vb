@@ -424,7 +424,7 @@ Partial Public Class FormPrincipal
     Private Sub ButtonAyuda_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAyuda.Click
         ' Opens the manual with the viewer associated with PDF files. The file is expected to be
         ' in PathDescargar.
-        Process.Start(PathDescargar & "\Manual Aplicativo CYSALOR Mivavik.pdf")
+        AbrirDocumento(PathDescargar & "\Manual Aplicativo CYSALOR Mivavik.pdf")
     End Sub
     
     ''' <summary>

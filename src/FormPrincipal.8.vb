@@ -60,12 +60,7 @@ Partial Public Class FormPrincipal
 
         Dim Archivo As String = PathDescargar & "\Cupon " & Replace(LabelCUITGenera.Text, "-", "") & " " & MaskedTextBoxPeriodo.Text & " " & Mid(Tipo, 1, 1) & ".pdf"
         Documento.Save(Archivo)
-        ' Mono's Process.Start opens no document that is not a program: there xdg-open opens it.
-        If Type.GetType("Mono.Runtime") Is Nothing Then
-            Process.Start(Archivo)
-        Else
-            Process.Start("xdg-open", """" & Replace(Archivo, "\", "/") & """")
-        End If
+        AbrirDocumento(Archivo)
     End Sub
 
     ''' <summary>

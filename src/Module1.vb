@@ -481,4 +481,16 @@ Module Module1
         Return Regex.IsMatch(sMail, "^([\w-]+\.)*?[\w-]+@[\w-]+\.([\w-]+\.)*?[\w]+$")
     End Function
 
+    ''' <summary>
+    ''' Opens a document with the viewer associated with its type. Mono's Process.Start opens no
+    ''' document that is not a program: there xdg-open opens it.
+    ''' </summary>
+    Public Sub AbrirDocumento(ByVal Archivo As String)
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            Process.Start(Archivo)
+        Else
+            Process.Start("xdg-open", """" & Replace(Archivo, "\", "/") & """")
+        End If
+    End Sub
+
 End Module

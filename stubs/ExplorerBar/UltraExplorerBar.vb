@@ -110,8 +110,9 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
+        ''' <summary>The form's InitializeComponent still holds layout suspended here: the groups are placed at once.</summary>
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            PerformLayout()
+            Colocar()
             Invalidate()
         End Sub
 
@@ -131,6 +132,11 @@ Namespace Infragistics.Win.UltraWinExplorerBar
 
         Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
+            Colocar()
+        End Sub
+
+        ''' <summary>Hides the containers of hidden groups and places the others below their headers.</summary>
+        Private Sub Colocar()
             For Each g As UltraExplorerBarGroup In Groups
                 If g.Container IsNot Nothing Then g.Container.Visible = g.Visible
             Next

@@ -81,7 +81,29 @@ Public Class AfipTests
                         p.Principal.ComboBoxEmpresasEmpresas.SelectedIndex = 0
                     End Sub)
             Assert.Equal("S", p.Dato("SELECT Verificada AS Valor FROM Empresas"))
+            p.Hacer(Sub() p.Principal.ButtonModificarEmpresa.PerformClick())
+            Assert.Equal("S", p.Dato("SELECT Verificada AS Valor FROM Empresas"))
             Assert.Empty(p.Mensajes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ModificarGuardaLaVerificacionDeLaEmpresaAbiertaNoLaDeUnCuitAnterior()
+        Using p = Iniciar()
+            CargarEmpresa(p, 1, "20-11111111-2", verificada:="N")
+            CargarEmpresa(p, 2, "30-71234567-1")
+            ' A check that passes, then a company the padron does not know, then a verified one.
+            NuevaEmpresa(p, "27-30111222-5")
+            p.Hacer(Sub()
+                        Dim f = p.Principal
+                        f.ButtonCancelarEmpresa.PerformClick()
+                        f.ComboBoxEmpresasEmpresas.SelectedIndex = 0
+                        f.ButtonModificarEmpresa.PerformClick()
+                        f.ComboBoxEmpresasEmpresas.SelectedIndex = 1
+                        f.ButtonModificarEmpresa.PerformClick()
+                    End Sub)
+            Assert.Equal("Verifique el CUIT, no es correcto", p.UltimoMensaje)
+            Assert.Equal("N|S", p.Dato("SELECT Group_Concat(Verificada, '|') AS Valor FROM Empresas"))
         End Using
     End Sub
 

@@ -28,6 +28,36 @@ Public Class InicioTests
                     End Sub)
             Assert.Equal(3, p.Mensajes.Count)
             Assert.StartsWith("Los datos del estudio contable", p.UltimoMensaje)
+            ' At the scale the forms run at, only the visible groups' buttons show, and the panels
+            ' hold their right-most controls.
+            CargarEstudio(p)
+            p.Hacer(Sub()
+                        Dim f = p.Principal
+                        Assert.True(f.ButtonEmpresas.Visible And f.ButtonGenerar.Visible)
+                        Assert.False(f.ButtonDescargaActualizaciones.Visible)
+                        f.ButtonEmpresas.PerformClick()
+                        Assert.True(f.GroupBoxEmpresa.ClientRectangle.Contains(f.ButtonNuevaEmpresa.Bounds))
+                        f.ButtonEmpresaCierra.PerformClick()
+                        f.ButtonEmpleados.PerformClick()
+                        Assert.True(f.GroupBoxEmpleados.ClientRectangle.Contains(f.ComboBoxSexo.Bounds))
+                        Assert.True(f.GroupBoxEmpleados.ClientRectangle.Contains(f.ButtonImportarEmpleados.Bounds))
+                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AyudaAbreElManualYElProgramaSigue()
+        Using p As New Programa()
+            ' The viewer of the test's own mailcap keeps a copy of what it is handed.
+            Dim Visto As String = Path.Combine(p.Carpeta, "visto.pdf")
+            File.WriteAllText(Path.Combine(p.Carpeta, "mailcap"), "application/pdf; cp %s '" & Visto & "'" & vbLf)
+            p.Hacer(Sub()
+                        ' The program's own folder, as PathDescargar is until a download folder is chosen.
+                        SyraRel.Module1.PathDescargar = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+                        p.Principal.ButtonAyuda.PerformClick()
+                    End Sub)
+            Programa.Esperar(Function() File.Exists(Visto) AndAlso TextoPdf(Visto).Contains("user manual"))
+            Assert.True(p.Hacer(Function() p.Principal.Visible))
         End Using
     End Sub
 
