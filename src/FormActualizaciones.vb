@@ -38,10 +38,12 @@ Public Class FormActualizaciones
         ' same thread.
         Application.DoEvents()
 
-        BajarArchivo("DortaVo-Bratemex.exe")
-        BajarZuwerfen(PathDescargar)
+        ' A download that fails has shown its error: the program stays open to try again.
+        Dim Bajados As Boolean = BajarArchivo("DortaVo-Bratemex.exe")
+        Bajados = BajarZuwerfen(PathDescargar) And Bajados
 
         ButtonDescarga.Enabled = True
+        If Not Bajados Then Exit Sub
 
         msg = "Los archivos DortaVo-Bratemex, Zuwerfen fueron descargados, el aplicativo se cerrará, luego copie los mismos a la carpeta  " & Chr(13) & Chr(10) & Chr(10) & Application.StartupPath
         style = MsgBoxStyle.OkOnly

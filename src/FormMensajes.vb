@@ -12,10 +12,11 @@ Public Class FormMensajes
     End Sub
 
     Private Sub CheckBoxNoMostrar_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxNoMostrar.CheckedChanged
-        ' Runs on every change of the box, so unchecking it also writes 'N'. CommitMode.Immediate
+        ' Runs on every change of the box: checked writes 'N', unchecked 'S' again. CommitMode.Immediate
         ' writes the change to the database file at once.
         myTrans = conn.BeginTransaction()
-        cmd = New SqlCeCommand("UPDATE Dominios SET DatoTexto = 'N' WHERE IdDominio = 'ULTREM'", conn)
+        cmd = New SqlCeCommand("UPDATE Dominios SET DatoTexto = @DatoTexto WHERE IdDominio = 'ULTREM'", conn)
+        cmd.Parameters.AddWithValue("@DatoTexto", IIf(CheckBoxNoMostrar.Checked, "N", "S"))
         cmd.Transaction = myTrans
         cmd.ExecuteNonQuery()
         myTrans.Commit(CommitMode.Immediate)

@@ -127,6 +127,15 @@ Partial Public Class FormPrincipal
                         Case "padron"
                             UrlPadron = node.InnerText
 
+                        Case "certificado_pass"
+                            ClaveCertificado = node.InnerText
+
+                        Case "Ftp_usr"
+                            Xml_Ftp_usr = node.InnerText
+
+                        Case "Ftp_pass"
+                            Xml_Ftp_pass = node.InnerText
+
                     End Select
 
                 Next
@@ -299,7 +308,7 @@ Partial Public Class FormPrincipal
         ' The "<>" placeholder in the message template is replaced with the reply's text field.
         TextoNuevoMensaje = Replace(TextoNuevoMensaje, "<>", TextoMsj)
 
-        If CInt(Replace(My.Application.Info.Version.ToString, ".", "")) < CInt(Replace(Trim(MaximaVersion), ".", "")) Then
+        If My.Application.Info.Version < New Version(Trim(MaximaVersion)) Then
             'Pone en gray todos los campos a fin de obligar a actualizar la versión
             msg = "Debe actualizar la versión, no tiene la mínima requerida " & Trim(MaximaVersion) & " para operar " & vbCrLf & "De Aceptar en esta ventana y haga click en el botón actualizaciones."
             style = MsgBoxStyle.OkOnly
@@ -340,9 +349,10 @@ Partial Public Class FormPrincipal
                 myTrans = conn.BeginTransaction()
 
                 ' Storing the new id in the ULTREM row marks the message as read, so it is not
-                ' forced on the next start.
-                cmd = New SqlServerCe.SqlCeCommand("UPDATE Dominios SET DatoNumerico = @DatoNumerico, DatoTexto = 'S' WHERE IdDominio = 'ULTREM'", conn)
+                ' forced on the next start; it shows again unless "No mostrar nuevamente" was checked.
+                cmd = New SqlServerCe.SqlCeCommand("UPDATE Dominios SET DatoNumerico = @DatoNumerico, DatoTexto = @DatoTexto WHERE IdDominio = 'ULTREM'", conn)
                 cmd.Parameters.AddWithValue("@DatoNumerico", NuevoMensaje)
+                cmd.Parameters.AddWithValue("@DatoTexto", IIf(FormMensajes.CheckBoxNoMostrar.Checked, "N", "S"))
                 cmd.Transaction = myTrans
                 cmd.ExecuteNonQuery()
 
@@ -401,6 +411,7 @@ Partial Public Class FormPrincipal
             Else
                 IdEmpresa = rdr.Item("MaxEmpresa") + 1
             End If
+            rdr.Close()
 
             'Inserta en la BD la nueva empresas
             myTrans = conn.BeginTransaction()
@@ -667,6 +678,7 @@ Partial Public Class FormPrincipal
         Else
             TextBoxRazonSocialConta.Text = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         If Len(TextBoxRazonSocialConta.Text) < 8 Then
             TextBoxRazonSocialConta.BackColor = Color.PaleVioletRed
@@ -680,6 +692,7 @@ Partial Public Class FormPrincipal
         Else
             TextBoxDireccionConta.Text = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         If Len(TextBoxDireccionConta.Text) < 8 Then
             TextBoxDireccionConta.BackColor = Color.PaleVioletRed
@@ -693,6 +706,7 @@ Partial Public Class FormPrincipal
         Else
             TextBoxLocalidadConta.Text = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         If Len(TextBoxLocalidadConta.Text) < 4 Then
             TextBoxLocalidadConta.BackColor = Color.PaleVioletRed
@@ -706,6 +720,7 @@ Partial Public Class FormPrincipal
         Else
             TextBoxTelefonoConta.Text = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         Dim TelefSinEspacio As String
         ' Spaces and dashes are removed before the check, e.g. "011 4555-1234" becomes
@@ -727,6 +742,7 @@ Partial Public Class FormPrincipal
         Else
             TextBoxMailConta.Text = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         ' An empty mail is marked the same as an invalid one.
         If Len(TextBoxMailConta.Text) > 0 Then
@@ -783,6 +799,7 @@ Partial Public Class FormPrincipal
                 ButtonCancelarEmpresa.Visible = True
 
             End If
+            rdrEmpresa.Close()
 
         End If
 

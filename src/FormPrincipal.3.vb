@@ -26,8 +26,13 @@ Partial Public Class FormPrincipal
         'Asignamos la transacción al comando
         cmd.Transaction = myTrans
 
-        'Ejecutamos la sentencia
-        cmd.ExecuteNonQuery()
+        'Ejecutamos la sentencia; si falla, se deshace antes de seguir con el error
+        Try
+            cmd.ExecuteNonQuery()
+        Catch
+            myTrans.Rollback()
+            Throw
+        End Try
         ' CommitMode.Immediate writes the change to the database file at commit instead of
         ' deferring the flush.
         myTrans.Commit(CommitMode.Immediate)
@@ -260,6 +265,7 @@ Partial Public Class FormPrincipal
             ButtonImportarEmpleados.Visible = True
             ButtonCancelarEmpleados.Visible = True
         End If
+        dr.Close()
 
     End Sub
 
@@ -273,6 +279,7 @@ Partial Public Class FormPrincipal
         dr.Read()
         ' IIf evaluates both branches before choosing, so the count column is read in either case.
         CantidadAfiliados = IIf(IsDBNull(dr.Item("CantidadAfiliados")), 0, dr.Item("CantidadAfiliados"))
+        dr.Close()
 
 
         cmd = New SqlCeCommand("SELECT CUIL, NombreApellido AS Nombre, FechaIngreso as Ingreso, Afiliado, Activo, IdEmpleado, Domicilio, Localidad, Categoria, Sexo FROM Empleados WHERE Empresa = " & IdEmpresa & " ORDER BY NombreApellido", conn)

@@ -44,12 +44,14 @@ Partial Public Class FormPrincipal
         Dim drCantidad As SqlCeDataReader = cmd.ExecuteReader()
         drCantidad.Read()
         CantidadEmpleados = drCantidad("Cantidad")
+        drCantidad.Close()
         ' This counts every affiliated employee of the company, active or not. The result is shown
         ' in LabelAfiliadosDeclara.
         cmd = New SqlCeCommand("SELECT Count(*) AS CantidadAfiliados FROM Empleados WHERE Empresa = " & IdEmpresa & " AND Afiliado = 'S'", conn)
         Dim drCantidadAfiliado As SqlCeDataReader = cmd.ExecuteReader()
         drCantidadAfiliado.Read()
         CantidadAfiliados = IIf(IsDBNull(drCantidadAfiliado("CantidadAfiliados")), 0, drCantidadAfiliado("CantidadAfiliados"))
+        drCantidadAfiliado.Close()
 
         cmd = New SqlCeCommand("SELECT Count(*) AS Cantidad FROM Empleados INNER JOIN Declaras ON Empleados.IdEmpleado = Declaras.Empleado" &
                                " WHERE Declaras.Empresa = " & IdEmpresa &
@@ -94,6 +96,7 @@ Partial Public Class FormPrincipal
             cmd.ExecuteNonQuery()
             myTrans.Commit(CommitMode.Immediate)
         End If
+        drCantidadDeclara.Close()
         ' From here on Text returns only the typed digits, with no prompt or literal characters,
         ' and the queries below compare Periodo against that. The statements above use whatever
         ' mask format was active when the method was entered.
@@ -158,6 +161,7 @@ Partial Public Class FormPrincipal
         NumTotalIntereses = IIf(IsDBNull(drTotales("SumInteres")), 0, drTotales("SumInteres"))
         LabelTotalIntereses.Text = Format(NumTotalIntereses, "###,##0.00")
         NumTotalDeposito = IIf(IsDBNull(drTotales("SumDeposito")), 0, drTotales("SumDeposito"))
+        drTotales.Close()
         LabeTotalDeposito.Text = Format(NumTotalDeposito, "###,##0.00")
 
         LabelEmpleadosDeclara.Text = CStr(DataGridViewDeclaras.RowCount)
@@ -232,6 +236,7 @@ Partial Public Class FormPrincipal
                     End If
                 End If
             End If
+            drBuscoSegundoVenc.Close()
         End If
         CargandoGrillaDeclara = False
     End Sub
@@ -359,6 +364,7 @@ Partial Public Class FormPrincipal
             Dim dr As SqlCeDataReader = cmd.ExecuteReader()
             dr.Read()
             IdMax = IIf(IsDBNull(dr("MaxId")), 1, dr("MaxId"))
+            dr.Close()
 
             myTrans = conn.BeginTransaction()
             cmd = New SqlCeCommand("INSERT INTO Empleados ( IdEmpleado, Empresa, CUIL, NombreApellido, FechaIngreso, Afiliado, Domicilio, Localidad, Categoria, Sexo, Activo ) VALUES " &

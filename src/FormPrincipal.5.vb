@@ -93,6 +93,7 @@ Partial Public Class FormPrincipal
                 If drGeneraEmpresa.Item("Verificada") = "N" Then
                     If VerificarCUIT(LabelCUITGenera.Text, "V") = False Then
                         MsgBox("Verifique el CUIT, no es correcto")
+                        drGeneraEmpresa.Close()
                         IniciaGroupGenerar = True
                         PreparaGroupBoxGenerar()
                         IniciaGroupGenerar = False
@@ -107,6 +108,7 @@ Partial Public Class FormPrincipal
                 MaskedTextBoxPeriodo.Enabled = True
                 MaskedTextBoxPeriodo.Focus()
             End If
+            drGeneraEmpresa.Close()
             ' Stored CUILs without dashes are rewritten in the 2-8-1 dashed form. This step runs
             ' whether or not the company row above was read, using the current IdEmpresa.
             cmd = New SqlCeCommand("SELECT CUIL, IdEmpleado FROM Empleados WHERE Empresa = @Empresa ORDER BY NombreApellido", conn)
@@ -123,6 +125,7 @@ Partial Public Class FormPrincipal
                     cmd.ExecuteNonQuery()
                 End If
             End While
+            drEmpleado.Close()
             myTrans.Commit(CommitMode.Immediate)
         End If
     End Sub
@@ -237,12 +240,14 @@ Partial Public Class FormPrincipal
             style = MsgBoxStyle.OkOnly
             title = "Aviso de validación"
             MsgBox(msg, style, title)
+            CargandoVencimientos = False
             Exit Sub
         Else
             msg = "No se pudo conectar con el servidor"
             style = MsgBoxStyle.OkOnly
             title = "Aviso de validación"
             MsgBox(msg, style, title)
+            CargandoVencimientos = False
             Exit Sub
         End If
         ' LabVencimiento is set only on a successful reply, so a later LostFocus on a full period
@@ -254,7 +259,7 @@ Partial Public Class FormPrincipal
 
     Private Sub ButtonImportarEmpleados_Click(sender As System.Object, e As System.EventArgs) Handles ButtonImportarEmpleados.Click
         Dim pathfiles As String = ""
-        OpenFileDialogEmpleados.Filter = "*.txt|*.csv"
+        OpenFileDialogEmpleados.Filter = "*.txt;*.csv|*.txt;*.csv"
         OpenFileDialogEmpleados.FileName = "*.*"
         If OpenFileDialogEmpleados.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If OpenFileDialogEmpleados.FileName = "" Then
@@ -269,6 +274,7 @@ Partial Public Class FormPrincipal
             Dim drmax As SqlCeDataReader = cmd.ExecuteReader()
             drmax.Read()
             Dim idempleado As Integer = IIf(IsDBNull(drmax.Item("MaxId")) = True, 1, drmax.Item("MaxId"))
+            drmax.Close()
 
             myTrans = conn.BeginTransaction()
             ' The company's employees are removed and the file rows are inserted inside one
@@ -282,7 +288,7 @@ Partial Public Class FormPrincipal
                 pathfiles = LineInput(1)
                 ' Each line is expected as CUIL;Name;Entry
                 ' date;Affiliated;Address;Town;Category;Sex. A line with fewer than eight fields
-                ' fails at its first missing index.
+                ' fails at its first missing index, and the company keeps its list.
                 Dim parts As Object = Split(pathfiles, ";")
 
                 ' Lines with an empty first field are skipped and do not consume an id.
@@ -310,6 +316,8 @@ Partial Public Class FormPrincipal
             myTrans.Commit(CommitMode.Immediate)
             CargarGrillaEmpleados()
         Catch ex As System.Exception
+            ' A line that fails undoes the delete and the lines inserted before it.
+            If Not myTrans Is Nothing Then myTrans.Dispose()
             MsgBox("Hay un error " & ex.Message)
         Finally
             ' File number 1 is released here even when a line fails, so the next import can open
@@ -336,7 +344,7 @@ Partial Public Class FormPrincipal
     Private Sub ImportarAportes(ByVal Separador As String, ByVal PrimerImporte As Integer)
         Dim Linea As String
         Dim Omitidos As String = ""
-        OpenFileDialogEmpleados.Filter = "*.txt|*.csv"
+        OpenFileDialogEmpleados.Filter = "*.txt;*.csv|*.txt;*.csv"
         OpenFileDialogEmpleados.FileName = "*.*"
         If OpenFileDialogEmpleados.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Try

@@ -170,15 +170,16 @@ Partial Public Class FormPrincipal
         cmd = New SqlCeCommand("SELECT CUIL, NombreApellido, Sexo, Domicilio, Localidad, Categoria FROM Declaras INNER JOIN Empleados ON Empleados.IdEmpleado = Declaras.Empleado WHERE Declaras.Empresa = @Empresa AND Periodo = @Periodo  AND Tipo = '" & IIf(RadioButtonOriginal.Checked, "O", "R") & "' ORDER BY NombreApellido", conn)
         cmd.Parameters.AddWithValue("@Empresa", IdEmpresa)
         cmd.Parameters.AddWithValue("@Periodo", MaskedTextBoxPeriodo.Text)
-        Dim rr As SqlCeDataReader = cmd.ExecuteReader()
-        Do While rr.Read()
-            If Trim(rr("nombreapellido")) = "" Then Exit Sub
-            If Trim(rr("Sexo")) = "" Then Exit Sub
-            If Trim(rr("Domicilio")) = "" Then Exit Sub
-            If Trim(rr("Localidad")) = "" Then Exit Sub
-            ' A category of 0 counts as missing, like a blank text field.
-            If rr("categoria") = 0 Then Exit Sub
-        Loop
+        Using rr As SqlCeDataReader = cmd.ExecuteReader()
+            Do While rr.Read()
+                If Trim(rr("nombreapellido")) = "" Then Exit Sub
+                If Trim(rr("Sexo")) = "" Then Exit Sub
+                If Trim(rr("Domicilio")) = "" Then Exit Sub
+                If Trim(rr("Localidad")) = "" Then Exit Sub
+                ' A category of 0 counts as missing, like a blank text field.
+                If rr("categoria") = 0 Then Exit Sub
+            Loop
+        End Using
 
         ' Amounts are multiplied by 100 and sent as whole cents. For example, a remuneration of
         ' 1234.56 becomes 123456 and is padded to "0000123456".
@@ -194,10 +195,10 @@ Partial Public Class FormPrincipal
             ' address, locality, category, entry date, remuneration, contribution, quota, others,
             ' interest. Note that Otros comes before Intereses, the reverse of the SELECT.
             If InfoEnvio = "" Then
-                ' Spaces become %20 because the text travels in a GET query string.
-                InfoEnvio = r("cuil") & "|" & Replace(NombreEmp, " ", "%20") & "|" & r("Sexo") & "|" & Replace(DomiEmp, " ", "%20") & "|" & Replace(LocalidadEmp, " ", "%20") & "|" & r("categoria") & "|" & r("FechaIngreso") & "|" & Format(r("Remuneracion"), "0000000000") & "|" & Format(r("Aporte"), "0000000000") & "|" & Format(r("Cuota"), "0000000000") & "|" & Format(r("Otros"), "0000000000") & "|" & Format(r("Intereses"), "0000000000")
+                ' The text travels in a GET query string: it is escaped where it is sent.
+                InfoEnvio = r("cuil") & "|" & NombreEmp & "|" & r("Sexo") & "|" & DomiEmp & "|" & LocalidadEmp & "|" & r("categoria") & "|" & r("FechaIngreso") & "|" & Format(r("Remuneracion"), "0000000000") & "|" & Format(r("Aporte"), "0000000000") & "|" & Format(r("Cuota"), "0000000000") & "|" & Format(r("Otros"), "0000000000") & "|" & Format(r("Intereses"), "0000000000")
             Else
-                InfoEnvio = InfoEnvio & "{" & r("cuil") & "|" & Replace(NombreEmp, " ", "%20") & "|" & r("Sexo") & "|" & Replace(DomiEmp, " ", "%20") & "|" & Replace(LocalidadEmp, " ", "%20") & "|" & r("categoria") & "|" & r("FechaIngreso") & "|" & Format(r("Remuneracion"), "0000000000") & "|" & Format(r("Aporte"), "0000000000") & "|" & Format(r("Cuota"), "0000000000") & "|" & Format(r("Otros"), "0000000000") & "|" & Format(r("Intereses"), "0000000000")
+                InfoEnvio = InfoEnvio & "{" & r("cuil") & "|" & NombreEmp & "|" & r("Sexo") & "|" & DomiEmp & "|" & LocalidadEmp & "|" & r("categoria") & "|" & r("FechaIngreso") & "|" & Format(r("Remuneracion"), "0000000000") & "|" & Format(r("Aporte"), "0000000000") & "|" & Format(r("Cuota"), "0000000000") & "|" & Format(r("Otros"), "0000000000") & "|" & Format(r("Intereses"), "0000000000")
             End If
             ' Totals are converted back from cents. The affiliate total counts only employees
             ' whose Cuota is not zero.
@@ -207,6 +208,7 @@ Partial Public Class FormPrincipal
             End If
         Loop
         r.Read()
+        r.Close()
         ' Every record, the last included, ends with "{". Two employees give "A|...{B|...{".
         InfoEnvio = InfoEnvio & "{"
     End Sub
@@ -247,7 +249,7 @@ Partial Public Class FormPrincipal
         ' From here on, the period Text has no prompt or literal characters. The Envios update
         ' earlier in this flow read it before this change.
         MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
-        rtado = WRequest(Xml_webserver & ":" & Xml_port & "/declara20?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&tipo=" & IIf(RadioButtonOriginal.Checked, "O", "R") & "&orden=" & OrdenDeclara & "&fechavencimiento=" & Para_Vencimiento & "&datos=" & InfoEnvio & "&canemp=" & LabelEmpleadosDeclara.Text & "&aporteemp=" & LabelTotalAporte.Text * 100 & "&aporteafi=" & LabelTotalCuota.Text * 100 & "&versionapp=" & Replace(My.Application.Info.Version.ToString, ".", ""), "GET", "")
+        rtado = WRequest(Xml_webserver & ":" & Xml_port & "/declara20?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&tipo=" & IIf(RadioButtonOriginal.Checked, "O", "R") & "&orden=" & OrdenDeclara & "&fechavencimiento=" & Para_Vencimiento & "&datos=" & Uri.EscapeDataString(InfoEnvio) & "&canemp=" & LabelEmpleadosDeclara.Text & "&aporteemp=" & LabelTotalAporte.Text * 100 & "&aporteafi=" & LabelTotalCuota.Text * 100 & "&versionapp=" & Replace(My.Application.Info.Version.ToString, ".", ""), "GET", "")
 
         If rtado = "ok" Then
             msg = "La transmisión se realizo. Se procede a imprimir el cupón de pago"
@@ -308,11 +310,11 @@ Partial Public Class FormPrincipal
         Dim PedazoInfoEnvio As String = InfoEnvio
         Do Until Trim(PedazoInfoEnvio) = ""
             ' Mid is 1-based. A 2500-character payload goes out as pieces of 1000, 1000 and 500
-            ' characters. The loop ends when the remainder trims to empty.
+            ' characters, each escaped whole. The loop ends when the remainder trims to empty.
             InfoEnvio = Mid(PedazoInfoEnvio, 1, 1000)
             Application.DoEvents()
             MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
-            rtado = WRequest(Xml_webserver & ":" & Xml_port & "/ingresapartsdd?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&envio=" & OrdenDeclara & "&parteenvio=" & InfoEnvio & "", "GET", "")
+            rtado = WRequest(Xml_webserver & ":" & Xml_port & "/ingresapartsdd?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&envio=" & OrdenDeclara & "&parteenvio=" & Uri.EscapeDataString(InfoEnvio) & "", "GET", "")
             If rtado <> "ok" Then
                 msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error l002"
                 style = MsgBoxStyle.OkOnly
@@ -327,7 +329,7 @@ Partial Public Class FormPrincipal
         Application.DoEvents()
         MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
         ' At this point InfoEnvio holds only the last piece sent.
-        rtado = WRequest(Xml_webserver & ":" & Xml_port & "/declaralarge20?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&tipo=" & IIf(RadioButtonOriginal.Checked, "O", "R") & "&orden=" & OrdenDeclara & "&fechavencimiento=" & Para_Vencimiento & "&datos=" & InfoEnvio & "&canemp=" & LabelEmpleadosDeclara.Text & "&aporteemp=" & LabelTotalAporte.Text * 100 & "&aporteafi=" & LabelTotalCuota.Text * 100 & "&versionapp=" & Replace(My.Application.Info.Version.ToString, ".", ""), "GET", "")
+        rtado = WRequest(Xml_webserver & ":" & Xml_port & "/declaralarge20?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&tipo=" & IIf(RadioButtonOriginal.Checked, "O", "R") & "&orden=" & OrdenDeclara & "&fechavencimiento=" & Para_Vencimiento & "&datos=" & Uri.EscapeDataString(InfoEnvio) & "&canemp=" & LabelEmpleadosDeclara.Text & "&aporteemp=" & LabelTotalAporte.Text * 100 & "&aporteafi=" & LabelTotalCuota.Text * 100 & "&versionapp=" & Replace(My.Application.Info.Version.ToString, ".", ""), "GET", "")
         If rtado = "ok" Then
             msg = "La transmisión se realizo. Se procede a imprimir el cupón de pago"
             style = MsgBoxStyle.OkOnly

@@ -246,6 +246,7 @@ Partial Public Class FormPrincipal
                 End If
             End If
         End If
+        rdr.Close()
         If Not DatosConta Then
             Exit Sub
         End If
@@ -264,6 +265,7 @@ Partial Public Class FormPrincipal
                 End If
             End If
         End If
+        rdr.Close()
         If Not DatosConta Then
             Exit Sub
         End If
@@ -282,6 +284,7 @@ Partial Public Class FormPrincipal
                 End If
             End If
         End If
+        rdr.Close()
         If Not DatosConta Then
             Exit Sub
         End If
@@ -295,18 +298,18 @@ Partial Public Class FormPrincipal
             If Trim(rdr.Item("DatoTexto")) = "" Then
                 DatosConta = False
             Else
-                If Len(rdr.Item("DatoTexto")) < 7 Then
+                If Len(Replace(Replace(rdr.Item("DatoTexto"), " ", ""), "-", "")) < 7 Then
                     DatosConta = False
                 Else
-                    ' Spaces and dashes are removed before the numeric test, so "555-1234" is
-                    ' accepted. The length test above counts them, though, so "55-5-12" reaches
-                    ' this test with 7 characters.
+                    ' Spaces and dashes are removed before both tests, so "555-1234" is
+                    ' accepted and "55-5-12" (5 digits) is not, as while typing.
                     If Not IsNumeric(Replace(Replace(rdr.Item("DatoTexto"), " ", ""), "-", "")) Then
                         DatosConta = False
                     End If
                 End If
             End If
         End If
+        rdr.Close()
         If Not DatosConta Then
             Exit Sub
         End If
@@ -328,6 +331,7 @@ Partial Public Class FormPrincipal
                 End If
             End If
         End If
+        rdr.Close()
         If Not DatosConta Then
             Exit Sub
         End If
@@ -338,7 +342,7 @@ Partial Public Class FormPrincipal
     ''' <summary>
     ''' Reads the firm's details and sends them to the server together with the company shown in the
     ''' generation panel. Name, address and locality go through Codificar. Phone and mail are sent
-    ''' as stored.
+    ''' as stored; every value is escaped for the query string.
     ''' </summary>
     Private Sub ChequearEmpresa()
         Dim respuestaws As String
@@ -359,6 +363,7 @@ Partial Public Class FormPrincipal
         Else
             MAPENOM = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
         MAPENOM = Codificar(MAPENOM)
         cmd = New SqlCeCommand("SELECT DatoTexto FROM Dominios WHERE IdDominio ='CONDOM'", conn)
         rdr = cmd.ExecuteReader
@@ -368,6 +373,7 @@ Partial Public Class FormPrincipal
         Else
             MAPEDOM = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
         MAPEDOM = Codificar(MAPEDOM)
         cmd = New SqlCeCommand("SELECT DatoTexto FROM Dominios WHERE IdDominio ='CONLOC'", conn)
         rdr = cmd.ExecuteReader
@@ -377,6 +383,7 @@ Partial Public Class FormPrincipal
         Else
             MAPELOC = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
         MAPELOC = Codificar(MAPELOC)
         cmd = New SqlCeCommand("SELECT DatoTexto FROM Dominios WHERE IdDominio ='CONTEL'", conn)
         rdr = cmd.ExecuteReader
@@ -386,6 +393,7 @@ Partial Public Class FormPrincipal
         Else
             MAPETEL = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
         cmd = New SqlCeCommand("SELECT DatoTexto FROM Dominios WHERE IdDominio ='CONMAIL'", conn)
         rdr = cmd.ExecuteReader
         rdr.Read()
@@ -394,9 +402,10 @@ Partial Public Class FormPrincipal
         Else
             MAPEML = rdr.Item("DatoTexto")
         End If
+        rdr.Close()
 
         
-        respuestaws = WRequest(Xml_webserver & ":" & Xml_port & "/okempresa?empresa_id=" & LabelCUITGenera.Text & "&nombre_id=" & Codificar(LabelDescripcionGenera.Text) & "&domicilio_id=" & Codificar(TextDomicilio) & "&localidad_id=" & Codificar(TextLocalidad) & " &estudiocontable=" & MAPENOM & " &domiciliocontable=" & MAPEDOM & " &localidadcontable=" & MAPELOC & " &telefonocontable=" & MAPETEL & " &mailcontable=" & MAPEML, "GET", "")
+        respuestaws = WRequest(Xml_webserver & ":" & Xml_port & "/okempresa?empresa_id=" & LabelCUITGenera.Text & "&nombre_id=" & Uri.EscapeDataString(Codificar(LabelDescripcionGenera.Text)) & "&domicilio_id=" & Uri.EscapeDataString(Codificar(TextDomicilio)) & "&localidad_id=" & Uri.EscapeDataString(Codificar(TextLocalidad)) & "&estudiocontable=" & Uri.EscapeDataString(MAPENOM) & "&domiciliocontable=" & Uri.EscapeDataString(MAPEDOM) & "&localidadcontable=" & Uri.EscapeDataString(MAPELOC) & "&telefonocontable=" & Uri.EscapeDataString(MAPETEL) & "&mailcontable=" & Uri.EscapeDataString(MAPEML), "GET", "")
         ' Only the exact replies "ok" and "existe" are recognised. Any other reply, including an
         ' empty one, gives error e008. The result is only left in msg and is not displayed here.
         If respuestaws = "ok" Then

@@ -9,6 +9,9 @@ Module Module1
     Public Xml_proxy As String
     Public Xml_Credentials_usr As String
     Public Xml_Credentials_pass As String
+    ' The download server's account, from the settings file.
+    Public Xml_Ftp_usr As String
+    Public Xml_Ftp_pass As String
 
     Public Conectado As Boolean
 
@@ -308,10 +311,10 @@ Module Module1
         End If
     End Function
 
-    'Esta función obtiene un archivo de un servidor FTP
-    Sub BajarZuwerfen(ByRef PathBajada As String)
+    'Esta función obtiene un archivo de un servidor FTP; False, tras mostrar el error, si no pudo
+    Function BajarZuwerfen(ByRef PathBajada As String) As Boolean
         'creamos un objeto con nuestras credenciales
-        Dim netCred As New Net.NetworkCredential("descargas@descargas.example", "FTP_PASSWORD")
+        Dim netCred As New Net.NetworkCredential(Xml_Ftp_usr, Xml_Ftp_pass)
 
         Dim RutaOrigen As String = PathBajada + "\Zuwerfen.exe"
         Dim NombreArchivo As String = "ZuwerfenBratemex.exe"
@@ -388,14 +391,16 @@ Module Module1
                 'Cerramos el objeto de respuesta al servidor
                 ftpresponse.Close()
             End Using
-
+            Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return False
         End Try
-    End Sub
+    End Function
 
-    Sub BajarArchivo(ByVal NameArchivo As String)
+    Function BajarArchivo(ByVal NameArchivo As String) As Boolean
         'creamos un objeto con nuestras credenciales
-        Dim netCred As New Net.NetworkCredential("descargas@descargas.example", "FTP_PASSWORD")
+        Dim netCred As New Net.NetworkCredential(Xml_Ftp_usr, Xml_Ftp_pass)
 
         Dim RutaOrigen As String = PathDescargar + "\" + NameArchivo
         Dim NombreArchivo As String = NameArchivo
@@ -472,10 +477,12 @@ Module Module1
                 'Cerramos el objeto de respuesta al servidor
                 ftpresponse.Close()
             End Using
-
+            Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Public Function validar_Mail(ByVal sMail As String) As Boolean
         Return Regex.IsMatch(sMail, "^([\w-]+\.)*?[\w-]+@[\w-]+\.([\w-]+\.)*?[\w]+$")

@@ -22,6 +22,8 @@ Module TicketAFIP
     ' AFIP's two addresses; LeerConexion takes them from the settings file when it names them.
     Public UrlWsaa As String = "https://wsaa.afip.gov.ar/ws/services/LoginCms?wsdl"
     Public UrlPadron As String = "https://aws.afip.gov.ar/sr-padron/webservices/personaServiceA5"
+    ' The password of the signing certificate p12-cyravia.p12, from the settings file.
+    Public ClaveCertificado As String
 
     Public XmlStrLoginTicketRequestTemplate As String = "<loginTicketRequest><header><uniqueId></uniqueId><generationTime></generationTime><expirationTime></expirationTime></header><service></service></loginTicketRequest>"
 
@@ -60,7 +62,7 @@ Module TicketAFIP
         Dim URLServicio As String
         Dim passwordPlaneo As String
         ArchivoCertificado = "p12-cyravia.p12"
-        passwordPlaneo = "CERT_PASSWORD"
+        passwordPlaneo = ClaveCertificado
         Dim resp As String
 
         resp = ""

@@ -74,8 +74,7 @@ Public Class Servidor
             Case "/declaralarge20"
                 Dim Clave As String = q("cuit") & "|" & q("periodo") & "|" & q("orden")
                 If Not Partes.ContainsKey(Clave) Then Return "no iniciado"
-                ' A piece may have cut a "%20" in two: the joined text is decoded once more.
-                Dim Datos As String = Replace(Partes(Clave), "%20", " ")
+                Dim Datos As String = Partes(Clave)
                 Partes.Remove(Clave)
                 Return Declarar(ruta, q, Datos)
         End Select

@@ -68,6 +68,7 @@ Namespace System.Data.SqlServerCe
     End Class
 
     Public Class SqlCeTransaction
+        Implements IDisposable
         Friend ReadOnly Transaccion As SqliteTransaction
 
         Friend Sub New(ByVal transaccion As SqliteTransaction)
@@ -80,6 +81,11 @@ Namespace System.Data.SqlServerCe
 
         Public Sub Rollback()
             Transaccion.Rollback()
+        End Sub
+
+        ''' <summary>A transaction neither committed nor rolled back is rolled back.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Transaccion.Dispose()
         End Sub
     End Class
 

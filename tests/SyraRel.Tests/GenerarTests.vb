@@ -64,7 +64,10 @@ Public Class InteresesYEnviosTests
 
     <Fact>
     Public Sub GenerarEnviaImprimeElCuponYNumeraLosEnvios()
-        Using p = IniciarCon("http://127.0.0.1|" & Puerto, AddressOf CargarEmpresaConEmpleados)
+        Using p = IniciarCon("http://127.0.0.1|" & Puerto, Sub(a)
+                                                             CargarEmpresaConEmpleados(a)
+                                                             a.Ejecutar("UPDATE Empleados SET Domicilio = 'MITRE 50 #3 & FONDO' WHERE IdEmpleado = 1")
+                                                         End Sub)
             AbrirPeriodo(p, "202611")
             CargarAportesDelPeriodo(p)
             Dim Cupon As String = Path.Combine(SyraRel.Module1.PathDescargar, "Cupon 30712345671 202611 O.pdf")
@@ -73,6 +76,7 @@ Public Class InteresesYEnviosTests
             Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
             Assert.Equal(1L, CLng(p.Dato("SELECT Orden AS Valor FROM Envios WHERE Empresa = 1 AND Periodo = 202611 AND Tipo = 'O'")))
             Assert.Equal(New Date(2001, 1, 1), p.Dato("SELECT SegundoVencimiento AS Valor FROM Envios"))
+            Assert.Contains("|ALVAREZ ANA|M|MITRE 50 #3 & FONDO|LOCALIDAD|", File.ReadAllText(Path.Combine(CarpetaRecaudacion, "declaraciones.txt")))
 
             Dim Texto As String = TextoPdf(Cupon)
             Assert.Contains("30-71234567-1", Texto)
@@ -129,10 +133,11 @@ Public Class InteresesYEnviosTests
         Using p = IniciarCon("http://127.0.0.1|" & Puerto, Sub(a)
                                                              CargarEstudio(a)
                                                              CargarEmpresa(a, 1, CuitEmpresa)
-                                                             ' Four employees with long names and addresses: more than one piece.
+                                                             ' Four employees with long names and addresses: more than one piece, cut where
+                                                             ' the text escaped for the query string would have a space.
                                                              For i As Integer = 1 To 4
                                                                  CargarEmpleado(a, i, "20-1000000" & i & "-1", "EMPLEADO NUMERO " & i & " CON UN NOMBRE BASTANTE LARGO")
-                                                                 a.Ejecutar("UPDATE Empleados SET Domicilio = '" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 12)) & "', Localidad = '" & String.Concat(Enumerable.Repeat("LOCALIDAD LEJANA ", 12)) & "' WHERE IdEmpleado = " & i)
+                                                                 a.Ejecutar("UPDATE Empleados SET Domicilio = '" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 10)) & "', Localidad = '" & String.Concat(Enumerable.Repeat("LOCALIDAD LEJANA ", 12)) & "' WHERE IdEmpleado = " & i)
                                                              Next
                                                          End Sub)
             AbrirPeriodo(p, "202611")
@@ -143,7 +148,7 @@ Public Class InteresesYEnviosTests
             Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
             Dim Recibido As String = File.ReadAllText(Path.Combine(CarpetaRecaudacion, "declaraciones.txt"))
             Assert.StartsWith("/declaralarge20|30-71234567-1|202611|O|1|", Recibido)
-            Assert.Equal(4, Recibido.Split("{"c).Count(Function(r) r.Contains("CON UN NOMBRE BASTANTE LARGO|M|" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 12)).Trim())))
+            Assert.Equal(4, Recibido.Split("{"c).Count(Function(r) r.Contains("CON UN NOMBRE BASTANTE LARGO|M|" & String.Concat(Enumerable.Repeat("AVENIDA LARGA ", 10)).Trim() & "|" & String.Concat(Enumerable.Repeat("LOCALIDAD LEJANA ", 12)).Trim() & "|")))
             
         End Using
     End Sub
@@ -224,44 +229,58 @@ Public Class MensajesTests
         Dim Servidor = Recaudacion(Puerto)
         Dim Leido As String = Nothing
         Dim Carpeta As String
+        ' "No mostrar nuevamente" checked on a new message is kept.
         Using p As New Programa("http://127.0.0.1|" & Puerto, dialogo:=Sub(f)
                                                                           Dim m = CType(f, SyraRel.FormMensajes)
                                                                           Leido = m.TextBoxFechaMensaje.Text & "|" & m.TextBoxMensaje.Text
+                                                                          m.CheckBoxNoMostrar.Checked = True
                                                                           m.ButtonGeneraCierra.PerformClick()
                                                                       End Sub)
             p.Borrar = False
             Carpeta = p.Carpeta
             Programa.Esperar(Function() p.Dato("SELECT DatoNumerico AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'") = 1)
+            Assert.Equal("N", p.Dato("SELECT DatoTexto AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'"))
             Assert.Equal("01/12/2026|Bienvenido. Período a declarar: noviembre 2026" & vbCrLf & vbLf & "Recuerde verificar los datos del estudio.", Leido)
             Assert.Equal("Servidor de recaudación en línea / Ult Ver : 01/12/2026", p.Hacer(Function() p.Principal.ToolStripStatusLabel1.Text))
+            p.Ejecutar("UPDATE Dominios SET DatoTexto = 'S' WHERE IdDominio = 'ULTREM'")
         End Using
-        ' Read, it shows again until "No mostrar nuevamente" is checked.
+        ' A message read that still shows: the box checked and unchecked again leaves it showing.
+        Dim Cerrado As Boolean
         Using p As New Programa("http://127.0.0.1|" & Puerto, Carpeta, Sub(f)
                                                                            Dim m = CType(f, SyraRel.FormMensajes)
                                                                            m.CheckBoxNoMostrar.Checked = True
+                                                                           m.CheckBoxNoMostrar.Checked = False
                                                                            m.ButtonGeneraCierra.PerformClick()
+                                                                           Cerrado = True
                                                                        End Sub)
             p.Borrar = True
-            Programa.Esperar(Function() p.Dato("SELECT DatoTexto AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'") = "N")
-            Assert.Empty(p.Dialogos)
+            Programa.Esperar(Function() Cerrado)
+            Assert.Equal("S", p.Dato("SELECT DatoTexto AS Valor FROM Dominios WHERE IdDominio = 'ULTREM'"))
         End Using
         Servidor.Detener()
     End Sub
 
     <Fact>
     Public Sub VersionMinimaMayorBloqueaLosPaneles()
-        Dim Ajustes As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServidorRecaudacion.xml")).Replace("version=""1.0.0.0""", "version=""9.0.0.0""")
         Dim Puerto As Integer
-        Dim Servidor = Recaudacion(Puerto, Ajustes)
-        Using p As New Programa("http://127.0.0.1|" & Puerto)
-            Programa.Esperar(Function() p.UltimoMensaje IsNot Nothing)
-            Assert.StartsWith("Debe actualizar la versión, no tiene la mínima requerida 9.0.0.0", p.UltimoMensaje)
-            p.Hacer(Sub()
-                        Assert.False(p.Principal.UltraExplorerBarContainerControl1.Enabled)
-                        Assert.False(p.Principal.UltraExplorerBarContainerControl2.Enabled)
-                    End Sub)
-        End Using
-        Servidor.Detener()
+        ' This version is 1.0.0.0: a minimum of 0.9.10.0 is older and blocks nothing, 1.0.0.10 is newer.
+        For Each Minima As String In {"0.9.10.0", "1.0.0.10"}
+            Dim Servidor = Recaudacion(Puerto, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServidorRecaudacion.xml")).Replace("version=""1.0.0.0""", "version=""" & Minima & """"))
+            Using p As New Programa("http://127.0.0.1|" & Puerto, dialogo:=Sub(f) f.Close())
+                If Minima = "0.9.10.0" Then
+                    Assert.Equal("Servidor de recaudación en línea / Ult Ver : 01/12/2026", p.Hacer(Function() p.Principal.ToolStripStatusLabel1.Text))
+                    Assert.Empty(p.Mensajes)
+                Else
+                    Programa.Esperar(Function() p.UltimoMensaje IsNot Nothing)
+                    Assert.StartsWith("Debe actualizar la versión, no tiene la mínima requerida 1.0.0.10", p.UltimoMensaje)
+                    p.Hacer(Sub()
+                                Assert.False(p.Principal.UltraExplorerBarContainerControl1.Enabled)
+                                Assert.False(p.Principal.UltraExplorerBarContainerControl2.Enabled)
+                            End Sub)
+                End If
+            End Using
+            Servidor.Detener()
+        Next
     End Sub
 
 End Class

@@ -155,6 +155,19 @@ Public Class PanelesTests
                     End Sub)
             Assert.Equal("27-55555555-6", p.Dato("SELECT CUIL AS Valor FROM Empleados WHERE NombreApellido = 'ESPINOZA ELSA'"))
             Assert.Equal(0L, p.Dato("SELECT Count(*) AS Valor FROM Empleados WHERE CUIL = '20-11111111-2'"))
+
+            ' A file with a line lacking fields leaves the list as it was, and the next change is stored.
+            File.WriteAllLines(Archivo, {"20777777778;GOMEZ GABRIELA;01/05/2021;S;CALLE 7;ROSARIO;1;F", "20888888889;HERRERA HUGO"})
+            ' Long enough for the harness to see the file dialog closed before it shows again.
+            Threading.Thread.Sleep(200)
+            p.ElegirArchivo(f.OpenFileDialogEmpleados, Archivo)
+            p.Hacer(Sub() f.ButtonImportarEmpleados.PerformClick())
+            Assert.StartsWith("Hay un error", p.UltimoMensaje)
+            p.Hacer(Sub()
+                        Alta("20-33333333-4", "carlos castro", 0, False)
+                        Assert.Equal("Empleados = 4", f.LabelCantidadEmpleados.Text)
+                    End Sub)
+            Assert.Equal(0L, p.Dato("SELECT Count(*) AS Valor FROM Empleados WHERE CUIL = '20-77777777-8'"))
         End Using
     End Sub
 
