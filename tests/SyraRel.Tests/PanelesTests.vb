@@ -158,8 +158,6 @@ Public Class PanelesTests
 
             ' A file with a line lacking fields leaves the list as it was, and the next change is stored.
             File.WriteAllLines(Archivo, {"20777777778;GOMEZ GABRIELA;01/05/2021;S;CALLE 7;ROSARIO;1;F", "20888888889;HERRERA HUGO"})
-            ' Long enough for the harness to see the file dialog closed before it shows again.
-            Threading.Thread.Sleep(200)
             p.ElegirArchivo(f.OpenFileDialogEmpleados, Archivo)
             p.Hacer(Sub() f.ButtonImportarEmpleados.PerformClick())
             Assert.StartsWith("Hay un error", p.UltimoMensaje)

@@ -65,13 +65,21 @@ Public Class Programa
         End Try
     End Function
 
+    ''' <summary>The dialogs handed to Dialogos that have closed since, as their VisibleChanged tells.</summary>
+    Private ReadOnly Cerrados As New Concurrent.ConcurrentQueue(Of Form)
+
     ''' <summary>Answers message boxes with OK, noting their text, and hands other modal forms to Dialogos.</summary>
     Private Sub Vigilar()
         Dim Atendidos As New HashSet(Of Form)
+        Dim Cerrado As Form = Nothing
         Do Until Fin
             Thread.Sleep(50)
-            ' A dialog shown again (Mono keeps one form per file dialog) is answered again.
+            ' A dialog shown again (Mono keeps one form per file dialog) is answered again, even
+            ' when it shows again before this loop has seen it closed.
             Atendidos.RemoveWhere(Function(a) Not a.Visible)
+            Do While Cerrados.TryDequeue(Cerrado)
+                Atendidos.Remove(Cerrado)
+            Loop
             For Each f As Form In Formularios()
                 Try
                     If Not f.Visible OrElse Not f.IsHandleCreated Then Continue For
@@ -86,13 +94,23 @@ Public Class Programa
                         f.BeginInvoke(Sub() f.DialogResult = DialogResult.OK)
                     ElseIf f.Modal AndAlso Dialogos.Count > 0 AndAlso Atendidos.Add(f) Then
                         Dim Accion As Action(Of Form) = Dialogos.Dequeue()
-                        f.BeginInvoke(Sub() Accion(f))
+                        f.BeginInvoke(Sub()
+                                          AddHandler f.VisibleChanged, AddressOf AlCerrarDialogo
+                                          Accion(f)
+                                      End Sub)
                     End If
                 Catch ex As InvalidOperationException
                     ' The form closed meanwhile.
                 End Try
             Next
         Loop
+    End Sub
+
+    Private Sub AlCerrarDialogo(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Dialogo As Form = CType(sender, Form)
+        If Dialogo.Visible Then Exit Sub
+        RemoveHandler Dialogo.VisibleChanged, AddressOf AlCerrarDialogo
+        Cerrados.Enqueue(Dialogo)
     End Sub
 
     ''' <summary>Runs a step on the UI thread, as the user's action would, and returns its result.</summary>
