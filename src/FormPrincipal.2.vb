@@ -11,9 +11,6 @@ Imports System.Security.Cryptography.Pkcs
 
 Imports System.Data.SqlServerCe
 
-Imports Bytescout.BarCode
-
-
 Partial Public Class FormPrincipal
     Inherits System.Windows.Forms.Form
 

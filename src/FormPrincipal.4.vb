@@ -1,5 +1,4 @@
 Imports System.Data.SqlServerCe
-Imports Bytescout.BarCode
 
 Partial Public Class FormPrincipal
     Inherits System.Windows.Forms.Form

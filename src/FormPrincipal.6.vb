@@ -1,13 +1,11 @@
 Imports System.Data.SqlServerCe
 Imports Infragistics.Win.UltraWinExplorerBar
 Imports Infragistics.Win
-Imports Bytescout.BarCode
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
 Imports System.Math
 Imports System.Drawing.Bitmap
 Imports PdfSharp
-Imports Infragistics.Win.UltraMessageBox
 
 Partial Public Class FormPrincipal
     Inherits System.Windows.Forms.Form

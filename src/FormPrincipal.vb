@@ -4,8 +4,6 @@ Imports System.Threading
 Imports System.Data.SqlServerCe
 Imports System.Drawing.Drawing2D
 Imports Infragistics.Win
-Imports Bytescout.BarCode
-Imports Infragistics.Win.UltraWinGrid
 Imports System.Deployment.Application
 
 

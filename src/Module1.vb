@@ -150,7 +150,6 @@ Module Module1
     End Function
 
     Public Function DigitoVerificador(ByVal CodigoDigito) As Integer
-        Dim sum_pro_prod As Integer
         Dim aDigitos(0 To 45) As Integer
         Dim i As Integer
         Dim multiplicador As Integer

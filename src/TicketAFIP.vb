@@ -59,7 +59,6 @@ Module TicketAFIP
     Function ObtenerTicket() As String
         Dim ArchivoCertificado As String
         Dim passwordSeguro As New SecureString
-        Dim URLServicio As String
         Dim passwordPlaneo As String
         ArchivoCertificado = "p12-cyravia.p12"
         passwordPlaneo = ClaveCertificado
