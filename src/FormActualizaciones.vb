@@ -8,7 +8,6 @@ Public Class FormActualizaciones
 
         ButtonDescarga.Enabled = False
 
-        Dim RUTA As String
         Dim ret As DialogResult
 
         Try
@@ -21,10 +20,9 @@ Public Class FormActualizaciones
                 .ShowNewFolderButton = False
                 ret = .ShowDialog()
                 If ret = DialogResult.OK Then
-                    RUTA = .SelectedPath
                     ' The chosen folder is kept in PathDescargar, which BajarZuwerfen and the help
                     ' button read later.
-                    PathDescargar = RUTA
+                    PathDescargar = .SelectedPath
                 Else
                     ButtonDescarga.Enabled = True
                     Exit Sub

@@ -348,7 +348,6 @@ Module Module1
                 Using mystream As Stream = ftpresponse.GetResponseStream()
                     'Establecemos el tamaño del buffer a 100
                     ' KB
-                    Dim s As Integer
 
                     'Y creamos el manejador final para almacenar
                     'el archivo obtenido del servidor.
@@ -360,11 +359,6 @@ Module Module1
 
                             'Leemos el stream obtenido del servidor
                             readCount = mystream.Read(buffer, 0, buffer.Length)
-
-                            'Evitamos un error en cascada, primero comprobando
-                            'que el cursor devuelto por el método Read del
-                            '_stream no se de cero (0)
-                            If readCount <> 0 Then s = readCount
 
                             'Y almacenamos el buffer del stream en el 
                             'manejador del archivo
@@ -402,10 +396,9 @@ Module Module1
         Dim netCred As New Net.NetworkCredential(Xml_Ftp_usr, Xml_Ftp_pass)
 
         Dim RutaOrigen As String = PathDescargar + "\" + NameArchivo
-        Dim NombreArchivo As String = NameArchivo
 
         'Creamos la solicitud
-        Dim strFTP As String = "ftp://descargas.example/" + NombreArchivo
+        Dim strFTP As String = "ftp://descargas.example/" + NameArchivo
 
         'creamos un objeto de solicitud de transferencia FTP y la adelantamos
         'al servidor especificado
@@ -434,7 +427,6 @@ Module Module1
                 Using mystream As Stream = ftpresponse.GetResponseStream()
                     'Establecemos el tamaño del buffer a 100
                     ' KB
-                    Dim s As Integer
 
                     'Y creamos el manejador final para almacenar
                     'el archivo obtenido del servidor.
@@ -446,11 +438,6 @@ Module Module1
 
                             'Leemos el stream obtenido del servidor
                             readCount = mystream.Read(buffer, 0, buffer.Length)
-
-                            'Evitamos un error en cascada, primero comprobando
-                            'que el cursor devuelto por el método Read del
-                            '_stream no se de cero (0)
-                            If readCount <> 0 Then s = readCount
 
                             'Y almacenamos el buffer del stream en el 
                             'manejador del archivo

@@ -59,13 +59,11 @@ Module TicketAFIP
     Function ObtenerTicket() As String
         Dim ArchivoCertificado As String
         Dim passwordSeguro As New SecureString
-        Dim passwordPlaneo As String
         ArchivoCertificado = "p12-cyravia.p12"
-        passwordPlaneo = ClaveCertificado
         Dim resp As String
 
         resp = ""
-        For Each c As Char In passwordPlaneo.ToCharArray
+        For Each c As Char In ClaveCertificado.ToCharArray
             passwordSeguro.AppendChar(c)
         Next
         passwordSeguro.MakeReadOnly()
@@ -166,10 +164,8 @@ Module TicketAFIP
                 Return "Certificado Vencido"
             End If
 
-            Dim Asciiutf As System.Text.Encoding = System.Text.Encoding.UTF8
-
             'Obtengo el mensaje en bytes
-            Dim msgLoginTicketRequestXmlFirmadoBytes As Byte() = Asciiutf.GetBytes(XmlLoginTicketRequest.OuterXml)
+            Dim msgLoginTicketRequestXmlFirmadoBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(XmlLoginTicketRequest.OuterXml)
 
             Dim cmsFirmadoPkcs7Bytes As Byte() = TicketAFIP.CertificadosX509Lib.FirmaBytesMensaje(msgLoginTicketRequestXmlFirmadoBytes, certFirmante)
 
@@ -194,12 +190,10 @@ Module TicketAFIP
 
         ' --------------------------
         ' PASO 4: Analizo el Login Ticket Response recibido del WSAA
-        Dim xmlNodoTicketResponse As String = loginTicketResponse
-
         Try
             XmlLoginTicketResponse = New Xml.XmlDocument()
             XmlLoginTicketResponse.XmlResolver = Nothing
-            XmlLoginTicketResponse.LoadXml(xmlNodoTicketResponse)
+            XmlLoginTicketResponse.LoadXml(loginTicketResponse)
 
             UniqueId = UInt32.Parse(XmlLoginTicketResponse.SelectSingleNode("//uniqueId").InnerText)
             GenerationTime = DateTime.Parse(XmlLoginTicketResponse.SelectSingleNode("//generationTime").InnerText)
