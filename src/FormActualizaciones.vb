@@ -43,7 +43,7 @@ Public Class FormActualizaciones
         ButtonDescarga.Enabled = True
         If Not Bajados Then Exit Sub
 
-        msg = "Los archivos DortaVo-Bratemex, Zuwerfen fueron descargados, el aplicativo se cerrará, luego copie los mismos a la carpeta  " & Chr(13) & Chr(10) & Chr(10) & Application.StartupPath
+        msg = "Los archivos DortaVo-Bratemex, Zuwerfen fueron descargados, el aplicativo se cerrará, luego copie los mismos a la carpeta  " & vbCrLf & vbLf & Application.StartupPath
         style = MsgBoxStyle.OkOnly
         title = "Fueron descargados 3 archivos"
 

@@ -368,7 +368,7 @@ Partial Public Class FormPrincipal
         ' The bar goes back to 1 at 100 and keeps cycling as a busy indicator until the server
         ' check stops TimerBar.
         ToolStripProgressBar.Value += 1
-        If ToolStripProgressBar.Value = 100 Then
+        If ToolStripProgressBar.Value = ToolStripProgressBar.Maximum Then
             ToolStripProgressBar.Value = 1
         End If
 

@@ -258,13 +258,13 @@ Partial Public Class FormPrincipal
         Else
             ' Known server replies map to fixed error codes. Any other reply shows e008.
             If rtado = "dif el monto de aportes" Then
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error d002"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error d002"
             ElseIf rtado = "can emp dif" Then
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error c005"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error c005"
             ElseIf rtado = "int negativos" Then
-                msg = "Verifique la version de su aplicativo" & Chr(13) & "Codigo error c017"
+                msg = "Verifique la version de su aplicativo" & vbCr & "Codigo error c017"
             Else
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error e008"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error e008"
             End If
             style = MsgBoxStyle.OkOnly
             title = "Aviso de transacción"
@@ -296,7 +296,7 @@ Partial Public Class FormPrincipal
         MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
         Dim rtado As String = WRequest(Xml_webserver & ":" & Xml_port & "/iniciarpartsdd?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&envio=" & OrdenDeclara & "", "GET", "")
         If rtado <> "ok" Then
-            msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error l001"
+            msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error l001"
             style = MsgBoxStyle.OkOnly
             title = "Aviso de transacción"
             MsgBox(msg, style, title)
@@ -314,7 +314,7 @@ Partial Public Class FormPrincipal
             MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
             rtado = WRequest(Xml_webserver & ":" & Xml_port & "/ingresapartsdd?cuit=" & LabelCUITGenera.Text & "&periodo=" & MaskedTextBoxPeriodo.Text & "&envio=" & OrdenDeclara & "&parteenvio=" & Uri.EscapeDataString(InfoEnvio) & "", "GET", "")
             If rtado <> "ok" Then
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error l002"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error l002"
                 style = MsgBoxStyle.OkOnly
                 title = "Aviso de transacción"
                 MsgBox(msg, style, title)
@@ -336,13 +336,13 @@ Partial Public Class FormPrincipal
             ActualizaEnvio()
         Else
             If rtado = "dif el monto de aportes" Then
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error d002"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error d002"
             ElseIf rtado = "can emp dif" Then
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error c005"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error c005"
             ElseIf rtado = "int negativos" Then
-                msg = "Verifique la version de su aplicativo" & Chr(13) & "Codigo error c017"
+                msg = "Verifique la version de su aplicativo" & vbCr & "Codigo error c017"
             Else
-                msg = "No se pudo efectuar la validación de los datos." & Chr(13) & "Codigo error e008"
+                msg = "No se pudo efectuar la validación de los datos." & vbCr & "Codigo error e008"
             End If
             style = MsgBoxStyle.OkOnly
             title = "Aviso de transacción"

@@ -60,7 +60,7 @@ Partial Public Class FormPrincipal
         ' Upper-casing comes first, so the checks below see the converted character.
         e.KeyChar = UCase(e.KeyChar)
         ' Enter moves on to the mail field, which is the next field in the firm form.
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             TextBoxMailConta.Focus()
         End If
         ' Typed apostrophes, semicolons and commas are discarded.
@@ -93,7 +93,7 @@ Partial Public Class FormPrincipal
     
     Private Sub TextBoxMailConta_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxMailConta.KeyPress
         ' Enter moves focus to the modify button.
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             ButtonModificaConta.Focus()
         End If
         ' Apostrophes, commas and spaces are discarded as they are typed.
@@ -414,7 +414,7 @@ Partial Public Class FormPrincipal
             If respuestaws = "existe" Then
                 msg = "ya existia"
             Else
-                msg = "No se pudo ingresar" & Chr(13) & "Codigo error e008"
+                msg = "No se pudo ingresar" & vbCr & "Codigo error e008"
             End If
         End If
     End Sub

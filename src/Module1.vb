@@ -100,9 +100,9 @@ Module Module1
             SoloNumeros = Keyascii
         End If
         Select Case Keyascii
-            Case 8 '<BACKSPACE>
+            Case Keys.Back
                 SoloNumeros = Keyascii
-            Case 13 ' ENTER
+            Case Keys.Enter
                 SoloNumeros = Keyascii
         End Select
     End Function
@@ -114,9 +114,9 @@ Module Module1
             SoloNumerosCUI = Keyascii
         End If
         Select Case Keyascii
-            Case 8 '<BACKSPACE>
+            Case Keys.Back
                 SoloNumerosCUI = Keyascii
-            Case 13 ' ENTER
+            Case Keys.Enter
                 SoloNumerosCUI = Keyascii
         End Select
     End Function
@@ -127,9 +127,9 @@ Module Module1
             SoloNumerosMoneda = Keyascii
         End If
         Select Case Keyascii
-            Case 8 '<BACKSPACE>
+            Case Keys.Back
                 SoloNumerosMoneda = Keyascii
-            Case 13 ' ENTER
+            Case Keys.Enter
                 SoloNumerosMoneda = Keyascii
         End Select
     End Function
@@ -142,9 +142,9 @@ Module Module1
             SoloNumerosDate = Keyascii
         End If
         Select Case Keyascii
-            Case 8 '<BACKSPACE>
+            Case Keys.Back
                 SoloNumerosDate = Keyascii
-            Case 13 ' ENTER
+            Case Keys.Enter
                 SoloNumerosDate = Keyascii
         End Select
     End Function
