@@ -36,7 +36,7 @@ Partial Public Class FormPrincipal
     ''' <summary>
     ''' The shared connection is closed once the main form closes.
     ''' </summary>
-    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormPrincipal_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         conn.Close()
     End Sub
 
@@ -46,7 +46,7 @@ Partial Public Class FormPrincipal
         InitializeComponent()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormPrincipal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         PathDescargar = Windows.Forms.Application.StartupPath
 
@@ -258,9 +258,9 @@ Partial Public Class FormPrincipal
 
     Private Sub TimerWebService_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerWebService.Tick
         Dim P As Integer
-        Dim Pos0 As String
-        Dim Vez0 As Object
-        Dim MaximaVersion As String = ""
+        Dim Respuesta As String
+        Dim Campos As Object
+        Dim VersionMinima As String = ""
         Dim TextoMsj As String = ""
         Dim TextoMsjBase As String = ""
         Dim Xml_webserver_vector As Object
@@ -274,20 +274,20 @@ Partial Public Class FormPrincipal
             ' server is known.
             For P = 0 To UBound(Dir_Array)
                 Xml_webserver_vector = Split(Dir_Array(P), "|")
-                Pos0 = WRequest(Xml_webserver_vector(0) & ":" & Xml_webserver_vector(1) & "/mensajesApp", "GET", "")
-                If Mid(Pos0, 1, 6) = "webmsj" Then
+                Respuesta = WRequest(Xml_webserver_vector(0) & ":" & Xml_webserver_vector(1) & "/mensajesApp", "GET", "")
+                If Mid(Respuesta, 1, 6) = "webmsj" Then
 
                     ' The reply fields are split on "|": 1 is the status text, 2 the minimum
                     ' version, 3 the date, 4 the message id, 5 the message template and 6 the text
                     ' for its "<>" placeholder.
-                    Vez0 = Split(Pos0, "|")
+                    Campos = Split(Respuesta, "|")
 
-                    TextoMsjBase = Vez0(1) & " / Ult Ver : " & Vez0(3)
-                    MaximaVersion = Vez0(2)
-                    FechaNuevoMensaje = Vez0(3)
-                    NuevoMensaje = Vez0(4)
-                    TextoNuevoMensaje = Vez0(5)
-                    TextoMsj = Vez0(6)
+                    TextoMsjBase = Campos(1) & " / Ult Ver : " & Campos(3)
+                    VersionMinima = Campos(2)
+                    FechaNuevoMensaje = Campos(3)
+                    NuevoMensaje = Campos(4)
+                    TextoNuevoMensaje = Campos(5)
+                    TextoMsj = Campos(6)
                     'Si funciona acá ya está conectada y debe reemplazar el webserver
                     Xml_webserver = Xml_webserver_vector(0)
                     Xml_port = Xml_webserver_vector(1)
@@ -305,9 +305,9 @@ Partial Public Class FormPrincipal
         ' The "<>" placeholder in the message template is replaced with the reply's text field.
         TextoNuevoMensaje = Replace(TextoNuevoMensaje, "<>", TextoMsj)
 
-        If My.Application.Info.Version < New Version(Trim(MaximaVersion)) Then
+        If My.Application.Info.Version < New Version(Trim(VersionMinima)) Then
             'Pone en gray todos los campos a fin de obligar a actualizar la versión
-            msg = "Debe actualizar la versión, no tiene la mínima requerida " & Trim(MaximaVersion) & " para operar " & vbCrLf & "De Aceptar en esta ventana y haga click en el botón actualizaciones."
+            msg = "Debe actualizar la versión, no tiene la mínima requerida " & Trim(VersionMinima) & " para operar " & vbCrLf & "De Aceptar en esta ventana y haga click en el botón actualizaciones."
             style = MsgBoxStyle.OkOnly
             title = "Chequeo de versión mínima"
             MsgBox(msg, style, title)

@@ -71,7 +71,7 @@ Partial Public Class FormPrincipal
     End Sub
 
     Private Sub ButtonSalir_Click(sender As Object, e As EventArgs) Handles ButtonSalir.Click
-        ' Closing the main form ends the program; Form1_FormClosed closes the connection.
+        ' Closing the main form ends the program; FormPrincipal_FormClosed closes the connection.
         Me.Close()
     End Sub
 

@@ -183,13 +183,13 @@ Partial Public Class FormPrincipal
         ' This lets the cleared labels and the disabled tab repaint before the blocking server
         ' request.
         Application.DoEvents()
-        Dim strStreamReader As String
+        Dim Respuesta As String
         MaskedTextBoxPeriodo.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
         ' The mask format is switched to ExcludePromptAndLiterals first, so Text yields only the
         ' period digits for the query string.
-        strStreamReader = WRequest(Xml_webserver & ":" & Xml_port & "/vencimiento?periodo=" & MaskedTextBoxPeriodo.Text & "&empresa=" & LabelCUITGenera.Text & "", "GET", "")
-        If Mid(strStreamReader, 1, 3) = "ven" Then
-            Dim parts As Object = Split(strStreamReader, "|")
+        Respuesta = WRequest(Xml_webserver & ":" & Xml_port & "/vencimiento?periodo=" & MaskedTextBoxPeriodo.Text & "&empresa=" & LabelCUITGenera.Text & "", "GET", "")
+        If Mid(Respuesta, 1, 3) = "ven" Then
+            Dim parts As Object = Split(Respuesta, "|")
             Dim ultimoDigitoCuit As String = Strings.Right(LabelCUITGenera.Text, 1)
             ' The due date depends on the CUIT's last digit, two digits per slot. A CUIT ending in
             ' 0 or 1 takes parts(1), 2 or 3 takes parts(2), and so on up to 8 or 9 taking
@@ -235,7 +235,7 @@ Partial Public Class FormPrincipal
             CargandoVencimientos = False
             RadioButtonPrimerVencimiento.Checked = True
             DateTimePickerSegundoVencimiento.Enabled = False
-        ElseIf strStreamReader = "no existe" Then
+        ElseIf Respuesta = "no existe" Then
             msg = "No existen fechas para el periodo indicado"
             style = MsgBoxStyle.OkOnly
             title = "Aviso de validación"
