@@ -70,7 +70,7 @@ Public Class InteresesYEnviosTests
                                                          End Sub)
             AbrirPeriodo(p, "202611")
             CargarAportesDelPeriodo(p)
-            Dim Cupon As String = Path.Combine(SyraRel.Module1.PathDescargar, "Cupon 30712345671 202611 O.pdf")
+            Dim Cupon As String = Path.Combine(SyraRel.Utilidades.PathDescargar, "Cupon 30712345671 202611 O.pdf")
             File.Delete(Cupon)
             p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))
             Assert.Equal("La transmisión se realizo. Se procede a imprimir el cupón de pago", p.UltimoMensaje)
@@ -88,7 +88,7 @@ Public Class InteresesYEnviosTests
             Assert.Contains("Afiliados: 2", Texto)
             ' CUIT, period, deposit in cents and due date, then the check digit of all of them.
             Dim Codigo As String = "30712345671" & "202611" & "0000012500" & "20261210"
-            Assert.Contains(Codigo & SyraRel.Module1.DigitoVerificador(Codigo), Texto)
+            Assert.Contains(Codigo & SyraRel.Utilidades.DigitoVerificador(Codigo), Texto)
 
             ' The same period sent again is the second sending.
             p.Hacer(Sub() Programa.Clic(p.Principal.ButtonGeneraDeclara))

@@ -53,7 +53,7 @@ Public Class InicioTests
             File.WriteAllText(Path.Combine(p.Carpeta, "mailcap"), "application/pdf; cp %s '" & Visto & "'" & vbLf)
             p.Hacer(Sub()
                         ' The program's own folder, as PathDescargar is until a download folder is chosen.
-                        SyraRel.Module1.PathDescargar = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+                        SyraRel.Utilidades.PathDescargar = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
                         p.Principal.ButtonAyuda.PerformClick()
                     End Sub)
             Programa.Esperar(Function() File.Exists(Visto) AndAlso TextoPdf(Visto).Contains("user manual"))

@@ -54,7 +54,7 @@ Public Class Programa
         Esperar(Function() Hacer(Function() Principal.ToolStripStatusLabel1.Text <> "Version Web Service" Or (Principal.Enabled And Not Principal.UltraExplorerBarContainerControl1.Enabled)))
         ' Under the test host the start-up folder is the SDK's: the files the program writes go to
         ' the working folder, as they go to the folder chosen in FormActualizaciones.
-        Hacer(Sub() SyraRel.Module1.PathDescargar = Me.Carpeta)
+        Hacer(Sub() SyraRel.Utilidades.PathDescargar = Me.Carpeta)
     End Sub
 
     Private Shared Function Formularios() As Form()
@@ -193,7 +193,7 @@ Public Class Programa
     ''' <summary>The column Valor of the first row of a query on the program's own database.</summary>
     Public Function Dato(ByVal sql As String) As Object
         Return Hacer(Function()
-                         Dim lector As SqlCeDataReader = New SqlCeCommand(sql, SyraRel.Module1.conn).ExecuteReader()
+                         Dim lector As SqlCeDataReader = New SqlCeCommand(sql, SyraRel.Utilidades.conn).ExecuteReader()
                          Dim Valor As Object = If(lector.Read(), lector.Item("Valor"), Nothing)
                          lector.Close()
                          Return Valor
@@ -201,7 +201,7 @@ Public Class Programa
     End Function
 
     Public Sub Ejecutar(ByVal sql As String)
-        Hacer(Sub() Call New SqlCeCommand(sql, SyraRel.Module1.conn).ExecuteNonQuery())
+        Hacer(Sub() Call New SqlCeCommand(sql, SyraRel.Utilidades.conn).ExecuteNonQuery())
     End Sub
 
     ''' <summary>Whether the program has ended (its main form closed).</summary>

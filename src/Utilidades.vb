@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 
-Module Module1
+Module Utilidades
 
     Public conn As SqlCeConnection
     Public Xml_proxy As String
