@@ -178,7 +178,7 @@ Partial Public Class FormPrincipal
         End If
     End Sub
     
-    Private Sub ButtonDatosConta_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDatosConta.Click
+    Private Sub ButtonDatosConta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDatosConta.Click
         DesactivaBarra()
         GroupBoxEstudioContable.Top = 4
         GroupBoxEstudioContable.Left = 208
@@ -216,7 +216,7 @@ Partial Public Class FormPrincipal
         End If
     End Sub
     
-    Private Sub ButtonDescargaActualizaciones_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDescargaActualizaciones.Click
+    Private Sub ButtonDescargaActualizaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDescargaActualizaciones.Click
         ' The updates dialog is modal, so the main window waits until it closes.
         My.Forms.FormActualizaciones.ShowDialog()
     End Sub
