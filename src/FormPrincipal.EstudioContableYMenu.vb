@@ -298,12 +298,13 @@ Partial Public Class FormPrincipal
             If Trim(rdr.Item("DatoTexto")) = "" Then
                 DatosConta = False
             Else
-                If Len(Replace(Replace(rdr.Item("DatoTexto"), " ", ""), "-", "")) < 7 Then
+                ' Spaces and dashes are removed before both tests, so "555-1234" is
+                ' accepted and "55-5-12" (5 digits) is not, as while typing.
+                Dim TelefonoSinEspacios As String = Replace(Replace(rdr.Item("DatoTexto"), " ", ""), "-", "")
+                If Len(TelefonoSinEspacios) < 7 Then
                     DatosConta = False
                 Else
-                    ' Spaces and dashes are removed before both tests, so "555-1234" is
-                    ' accepted and "55-5-12" (5 digits) is not, as while typing.
-                    If Not IsNumeric(Replace(Replace(rdr.Item("DatoTexto"), " ", ""), "-", "")) Then
+                    If Not IsNumeric(TelefonoSinEspacios) Then
                         DatosConta = False
                     End If
                 End If
